@@ -1,0 +1,45 @@
+Namespace 文書
+	''' <summary>
+	''' Setting 命令 or 引数 changes the shared current Ruby settings. 既定の命令 and 既定の引数 only read the
+	''' separate default data and cannot be set.
+	''' </summary>
+	Public Class Rubyコマンドクラス
+		Inherits コマンドクラス
+
+		Public Sub New(ByVal 表示名 As String, ByVal 出力の文字コード As 文字コードクラス)
+			MyBase.New(表示名, 出力の文字コード)
+
+		End Sub
+
+		Public Overrides Property 命令() As String
+			Get
+				Return 設定クラス.データ.Rubyの命令
+			End Get
+			Set(ByVal value As String)
+				設定クラス.データ.Rubyの命令 = value
+			End Set
+		End Property
+
+		Public Overrides Property 引数() As String
+			Get
+				Return 設定クラス.データ.Rubyの引数
+			End Get
+			Set(ByVal value As String)
+				設定クラス.データ.Rubyの引数 = value
+			End Set
+		End Property
+
+		Public Overrides ReadOnly Property 既定の命令() As String
+			Get
+				Return 設定クラス.既定のデータ.Rubyの命令
+			End Get
+		End Property
+
+		Public Overrides ReadOnly Property 既定の引数() As String
+			Get
+				Return 設定クラス.既定のデータ.Rubyの引数
+			End Get
+		End Property
+
+	End Class 'Rubyコマンドクラス
+End Namespace
