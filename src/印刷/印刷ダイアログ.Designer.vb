@@ -24,9 +24,9 @@ Partial Class 印刷ダイアログ
     Private Sub InitializeComponent()
         Me.btn印刷する = New TextEditor.CustomButton()
         Me.btn閉じる = New TextEditor.CustomButton()
-        Me.cboプリンター = New TextEditor.プリンター選択ボックス()
-        Me.cbo用紙サイズ = New TextEditor.用紙サイズ選択ボックス()
-        Me.cbo用紙の向き = New TextEditor.用紙の向き選択ボックス()
+        Me.cboプリンター = New プリンター選択ボックス()
+        Me.cbo用紙サイズ = New 用紙サイズ選択ボックス()
+        Me.cbo用紙の向き = New 用紙の向き選択ボックス()
         Me.pnl左 = New TextEditor.CustomPanel()
         Me.lbl行間の単位 = New TextEditor.CustomLabel()
         Me.chk選択した範囲のみ = New TextEditor.CustomCheckBox()
@@ -35,8 +35,8 @@ Partial Class 印刷ダイアログ
         Me.lblフォントサイズの単位 = New TextEditor.CustomLabel()
         Me.lblフォントサイズ = New TextEditor.CustomLabel()
         Me.lblフォント名 = New TextEditor.CustomLabel()
-        Me.cboフォント名 = New TextEditor.フォント名選択ボックス()
-        Me.cboフォントサイズ = New TextEditor.フォントサイズ選択ボックス()
+        Me.cboフォント名 = New フォント名選択ボックス()
+        Me.cboフォントサイズ = New フォントサイズ選択ボックス()
         Me.grp余白 = New TextEditor.CustomGroupBox()
         Me.txt右余白 = New TextEditor.整数入力ボックス()
         Me.txt下余白 = New TextEditor.整数入力ボックス()
@@ -49,7 +49,7 @@ Partial Class 印刷ダイアログ
         Me.lbl用紙の向き = New TextEditor.CustomLabel()
         Me.lbl用紙サイズ = New TextEditor.CustomLabel()
         Me.lblプリンター = New TextEditor.CustomLabel()
-        Me.cntページ番号 = New TextEditor.ページ番号コントロール()
+        Me.cntページ番号 = New ページ番号コントロール()
         Me.prvプレビュー = New Hscl.PrintPreviewControl()
         Me.pnl左.SuspendLayout()
         Me.grp余白.SuspendLayout()
@@ -396,10 +396,10 @@ Partial Class 印刷ダイアログ
     End Sub
     Private WithEvents btn印刷する As TextEditor.CustomButton
     Private WithEvents btn閉じる As TextEditor.CustomButton
-    Private WithEvents cboプリンター As TextEditor.プリンター選択ボックス
-    Private WithEvents cbo用紙サイズ As TextEditor.用紙サイズ選択ボックス
-    Private WithEvents cbo用紙の向き As TextEditor.用紙の向き選択ボックス
-    Private WithEvents cntページ番号 As TextEditor.ページ番号コントロール
+    Private WithEvents cboプリンター As プリンター選択ボックス
+    Private WithEvents cbo用紙サイズ As 用紙サイズ選択ボックス
+    Private WithEvents cbo用紙の向き As 用紙の向き選択ボックス
+    Private WithEvents cntページ番号 As ページ番号コントロール
     Private WithEvents lbl用紙の向き As TextEditor.CustomLabel
     Private WithEvents lbl用紙サイズ As TextEditor.CustomLabel
     Private WithEvents lblプリンター As TextEditor.CustomLabel
@@ -415,8 +415,8 @@ Partial Class 印刷ダイアログ
     Private WithEvents lblフォントサイズの単位 As TextEditor.CustomLabel
     Private WithEvents lblフォントサイズ As TextEditor.CustomLabel
     Private WithEvents lblフォント名 As TextEditor.CustomLabel
-    Private WithEvents cboフォント名 As TextEditor.フォント名選択ボックス
-    Private WithEvents cboフォントサイズ As TextEditor.フォントサイズ選択ボックス
+    Private WithEvents cboフォント名 As フォント名選択ボックス
+    Private WithEvents cboフォントサイズ As フォントサイズ選択ボックス
     Private WithEvents txt行間 As TextEditor.整数入力ボックス
     Private WithEvents lbl行間 As TextEditor.CustomLabel
     Private WithEvents chk選択した範囲のみ As TextEditor.CustomCheckBox

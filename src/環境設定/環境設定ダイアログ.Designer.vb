@@ -51,8 +51,8 @@ Partial Class 環境設定ダイアログ
         Me.lblフォントサイズの単位 = New TextEditor.CustomLabel()
         Me.lblフォントサイズ = New TextEditor.CustomLabel()
         Me.lblフォント = New TextEditor.CustomLabel()
-        Me.cboフォントサイズ = New TextEditor.フォントサイズ選択ボックス()
-        Me.cboフォント名 = New TextEditor.フォント名選択ボックス()
+        Me.cboフォントサイズ = New フォントサイズ選択ボックス()
+        Me.cboフォント名 = New フォント名選択ボックス()
         Me.pge検索 = New System.Windows.Forms.TabPage()
         Me.lbl定型置換 = New TextEditor.CustomLabel()
         Me.lblWeb検索のURLの説明 = New TextEditor.CustomLabel()
@@ -63,7 +63,7 @@ Partial Class 環境設定ダイアログ
         Me.txt定型検索パターン = New TextEditor.CustomTextBox()
         Me.lbl定型検索パターン = New TextEditor.CustomLabel()
         Me.pgeコマンド = New System.Windows.Forms.TabPage()
-        Me.pnlコマンド = New TextEditor.コマンドコンテナー()
+        Me.pnlコマンド = New コマンドコンテナー()
         Me.pgeLaTeX = New System.Windows.Forms.TabPage()
         Me.CustomLabel1 = New TextEditor.CustomLabel()
         Me.lblサーバーのポート番号 = New TextEditor.CustomLabel()
@@ -71,7 +71,7 @@ Partial Class 環境設定ダイアログ
         Me.cboサーバーのポート番号 = New TextEditor.整数選択ボックス()
         Me.lbl既定のLaTeXエンジン = New TextEditor.CustomLabel()
         Me.txtパスワード = New TextEditor.CustomTextBox()
-        Me.cbo既定のLaTeXエンジン = New TextEditor.LaTeXエンジン選択ボックス()
+        Me.cbo既定のLaTeXエンジン = New LaTeXエンジン選択ボックス()
         Me.lblパスワード = New TextEditor.CustomLabel()
         Me.chkメッセージに警告を含める = New TextEditor.CustomCheckBox()
         Me.cboサーバーのアドレス = New TextEditor.CustomComboBox()
@@ -79,9 +79,9 @@ Partial Class 環境設定ダイアログ
         Me.chkDVIファイルを削除する = New TextEditor.CustomCheckBox()
         Me.tabその他 = New System.Windows.Forms.TabPage()
         Me.lbl既定の改行コード = New TextEditor.CustomLabel()
-        Me.cbo既定の改行コード = New TextEditor.改行コード選択ボックス()
+        Me.cbo既定の改行コード = New 改行コード選択ボックス()
         Me.lbl既定の文字コード = New TextEditor.CustomLabel()
-        Me.cbo既定の文字コード = New TextEditor.文字コード選択ボックス()
+        Me.cbo既定の文字コード = New 文字コード選択ボックス()
         Me.lbl初期フォルダーの説明 = New TextEditor.CustomLabel()
         Me.btn初期フォルダー = New TextEditor.CustomButton()
         Me.txt初期フォルダー = New TextEditor.CustomTextBox()
@@ -836,8 +836,8 @@ Partial Class 環境設定ダイアログ
     Private WithEvents txt定型検索パターン As TextEditor.CustomTextBox
     Private WithEvents lbl定型検索パターン As TextEditor.CustomLabel
     Private WithEvents pge表示 As System.Windows.Forms.TabPage
-    Private WithEvents cboフォント名 As TextEditor.フォント名選択ボックス
-    Private WithEvents cboフォントサイズ As TextEditor.フォントサイズ選択ボックス
+    Private WithEvents cboフォント名 As フォント名選択ボックス
+    Private WithEvents cboフォントサイズ As フォントサイズ選択ボックス
     Private WithEvents lblフォントサイズの単位 As TextEditor.CustomLabel
     Private WithEvents lblフォントサイズ As TextEditor.CustomLabel
     Private WithEvents lblフォント As TextEditor.CustomLabel
@@ -868,12 +868,12 @@ Partial Class 環境設定ダイアログ
     Private WithEvents btn初期フォルダー As TextEditor.CustomButton
     Private WithEvents txt初期フォルダー As TextEditor.CustomTextBox
     Private WithEvents lbl初期フォルダー As TextEditor.CustomLabel
-    Private WithEvents pnlコマンド As TextEditor.コマンドコンテナー
+    Private WithEvents pnlコマンド As コマンドコンテナー
     Private WithEvents lbl初期フォルダーの説明 As TextEditor.CustomLabel
     Private WithEvents lbl既定の改行コード As TextEditor.CustomLabel
-    Private WithEvents cbo既定の改行コード As TextEditor.改行コード選択ボックス
+    Private WithEvents cbo既定の改行コード As 改行コード選択ボックス
     Private WithEvents lbl既定の文字コード As TextEditor.CustomLabel
-    Private WithEvents cbo既定の文字コード As TextEditor.文字コード選択ボックス
+    Private WithEvents cbo既定の文字コード As 文字コード選択ボックス
     Private WithEvents chkkanjiにファイルの文字コードを指定する As TextEditor.CustomCheckBox
     Private WithEvents chkDVIファイルを削除する As TextEditor.CustomCheckBox
     Private WithEvents lblサーバーのポート番号 As TextEditor.CustomLabel
@@ -881,7 +881,7 @@ Partial Class 環境設定ダイアログ
     Private WithEvents btn引数の説明 As TextEditor.CustomButton
     Friend WithEvents CustomGroupBox1 As TextEditor.CustomGroupBox
     Private WithEvents chkツールバーを表示する As TextEditor.CustomCheckBox
-    Private WithEvents cbo既定のLaTeXエンジン As TextEditor.LaTeXエンジン選択ボックス
+    Private WithEvents cbo既定のLaTeXエンジン As LaTeXエンジン選択ボックス
     Private WithEvents lbl既定のLaTeXエンジン As TextEditor.CustomLabel
     Private WithEvents chkリモートで実行する As TextEditor.CustomCheckBox
     Private WithEvents CustomLabel1 As TextEditor.CustomLabel
