@@ -245,7 +245,7 @@ Public Class 設定クラス
 
 #Region "プログラム実行タブ・設定ダイアログ"
         <DataMember(Order:=801)>
-        Public Batchの命令 As String = Environment.GetEnvironmentVariable("ComSpec")
+        Public Batchの命令 As String = If(Environment.GetEnvironmentVariable("ComSpec"), "")
         <DataMember(Order:=802)>
         Public Batchの引数 As String = "/c call ""$f"""
         <DataMember(Order:=803)>
@@ -304,6 +304,15 @@ Public Class 設定クラス
         Public XeLaTeXの命令 As String = "xelatex.exe"
         <DataMember(Order:=830)>
         Public XeLaTeXの引数 As String = "-interaction=nonstopmode ""$f"""
+        <DataMember(Order:=831)>
+        Public Juliaの命令 As String = "julia.exe"
+        <DataMember(Order:=832)>
+        Public Juliaの引数 As String = """$f"""
+#End Region
+
+#Region "パスワード入力ダイアログ"
+        <DataMember(Order:=901)>
+        Public 既定のcxtパスワード As String = ""
 #End Region
 
     End Class

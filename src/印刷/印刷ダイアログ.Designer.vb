@@ -1,4 +1,5 @@
 Namespace 印刷
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class 印刷ダイアログ
     Inherits TextEditor.個別ダイアログ
 

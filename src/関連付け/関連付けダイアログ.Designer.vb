@@ -1,6 +1,7 @@
 Imports System.Runtime.InteropServices
 
 Namespace 関連付け
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class 関連付けダイアログ
     Inherits 共有ダイアログ
 
