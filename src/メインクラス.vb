@@ -60,6 +60,10 @@ Public Class メインクラス
         Application.EnableVisualStyles()
         Application.SetCompatibleTextRenderingDefault(False)
 
+        ' Windows always has HKCU\Software\Classes, where 関連付けダイアログ writes; a fresh Mono
+        ' registry (~/.mono/registry) lacks it until created.
+        Registry.CurrentUser.CreateSubKey("Software\Classes").Close()
+
         ' 設定クラスの初期化
         設定クラス.ロードする()
         ' 各モジュールの初期化をここに記述
