@@ -1,6 +1,7 @@
 ' Plain stand-in for desktop programs that this machine does not have: Windows Explorer
 ' (explorer.exe /select,<file>), Adobe Reader (AcroRd32.exe <file>) and the desktop's URL opener
-' (xdg-open <url>, which Mono calls to show a web page). It opens nothing: it writes the name it was
+' (xdg-open <url>: Mono 6.x looks it up on the PATH for a URL but, by a fault of its own, never
+' starts it: mono/mono#19836). It opens nothing: it writes the name it was
 ' started under and its arguments to standard output and, when HOST_STANDIN_LOG is set, appends
 ' the same line to that file, so a person or a test can see what the program asked the host to do.
 Module HostStandIn
