@@ -93,6 +93,23 @@ Public Class CustomForm
         アイドル状態になったイベントを発生させる(e)
     End Sub
 
+    ''' <summary>
+    ''' Windows closes the owned forms when their owner closes, with the reason FormOwnerClosing, and
+    ''' the dialogs keep their settings when they close that way. Mono closes nothing, so the owned
+    ''' forms of this kind are closed here the same way.
+    ''' </summary>
+    Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
+        For Each 子 As CustomForm In Me.OwnedForms.OfType(Of CustomForm)().ToArray()
+            Dim 閉じる As New FormClosingEventArgs(CloseReason.FormOwnerClosing, False)
+            子.OnFormClosing(閉じる)
+            If Not 閉じる.Cancel Then
+                子.OnFormClosed(New FormClosedEventArgs(CloseReason.FormOwnerClosing))
+                子.Dispose()
+            End If
+        Next
+        MyBase.OnFormClosed(e)
+    End Sub
+
     Private Sub CustomForm_Disposed(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Disposed
         アイドルイベントを発生するか = False
     End Sub
