@@ -20,9 +20,9 @@ Public Class 読みやすさの結果リスト
     Public Sub 初期化する()
         Items.Clear()
         Columns.Clear()
-        列を追加する("項目", 100, HorizontalAlignment.Left)
-        列を追加する("結果", 95, HorizontalAlignment.Right)
-        列を追加する("適正値", 65, HorizontalAlignment.Right)
+        列を追加する("項目", 125, HorizontalAlignment.Left)
+        列を追加する("結果", 75, HorizontalAlignment.Right)
+        列を追加する("適正値", 62, HorizontalAlignment.Right)
     End Sub
 
     ' 読みやすさを評価して，結果を表示する
