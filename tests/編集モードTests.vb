@@ -1,0 +1,227 @@
+Imports System.Reflection
+Imports Sgry.Azuki
+Imports TextEditor.文書
+
+''' <summary>Edit boxes and document forms as the program builds them, and the classes they hold.</summary>
+Friend Module 編集モードテスト補助
+
+    Function 非公開(ByVal 対象 As Object, ByVal 名前 As String) As Object
+        Dim 型 As Type = 対象.GetType()
+        Dim 範囲 = BindingFlags.NonPublic Or BindingFlags.Instance
+        Do Until 型 Is Nothing
+            Dim f = 型.GetField(名前, 範囲)
+            If f IsNot Nothing Then Return f.GetValue(対象)
+            ' WithEvents fields are properties.
+            Dim p = 型.GetProperty(名前, 範囲)
+            If p IsNot Nothing Then Return p.GetValue(対象)
+            Dim m = 型.GetMethod(名前, 範囲, Nothing, Type.EmptyTypes, Nothing)
+            If m IsNot Nothing Then Return m.Invoke(対象, Nothing)
+            型 = 型.BaseType
+        Loop
+        Throw New MissingMemberException(名前)
+    End Function
+
+    ''' <summary>An edit box that has opened a file with this name and text.</summary>
+    Function 開く(ByVal ファイル名 As String, ByVal 本文 As String) As 編集ボックス
+        設定クラス.ロードする()
+        Dim パス = IO.Path.Combine(IO.Path.GetTempPath(), ファイル名)
+        IO.File.WriteAllText(パス, 本文)
+        Dim 編集 As New 編集ボックス
+        編集.初期化する()
+        編集.ファイルを開く(パス)
+        Return 編集
+    End Function
+
+    ''' <summary>A new document form, as 文書フォーム管理クラス builds it, with 本文 in plain mode.</summary>
+    Function 文書フォームを作る(ByVal 本文 As String) As 文書フォーム
+        設定クラス.ロードする()
+        ' Main reads the images beside the executable, which here is the test host.
+        Dim 辞書 = GetType(画像クラス).GetField("画像の辞書", BindingFlags.NonPublic Or BindingFlags.Static)
+        If 辞書.GetValue(Nothing) Is Nothing Then
+            辞書.SetValue(Nothing, [Enum].GetValues(GetType(画像クラス.サイズ型)).Cast(Of 画像クラス.サイズ型).
+                            ToDictionary(Function(サイズ) サイズ, Function(サイズ) New Dictionary(Of String, Image)))
+        End If
+        Dim フォーム As New 文書フォーム
+        フォーム.初期化する()
+        非公開(フォーム, "新規に開始する")
+        編集欄(フォーム).Document.Text = 本文
+        Return フォーム
+    End Function
+
+    Function 編集欄(ByVal フォーム As 文書フォーム) As 編集ボックス
+        Return CType(非公開(フォーム, "txt編集"), 編集ボックス)
+    End Function
+
+    ''' <summary>The classes of the characters of 部分 (its first occurrence from 位置), joined by ",".</summary>
+    Function 分類(ByVal doc As Document, ByVal 部分 As String, Optional ByVal 位置 As Integer = 0) As String
+        Dim 先頭 = doc.Text.IndexOf(部分, 位置, StringComparison.Ordinal)
+        Return String.Join(",", Enumerable.Range(先頭, 部分.Length).Select(Function(i) doc.GetCharClass(i)).Distinct())
+    End Function
+
+End Module
+
+''' <summary>Highlighting: the mode follows the extension, and each edit classifies the text again.</summary>
+Public Class 編集モードの色分けTests
+
+    <Fact>
+    Public Sub Pythonのファイルは開くと色分けされ編集のたびに分類し直される()
+        Dim 編集 = 開く("色分け.py", "def f(x):" & vbLf & "    return x  # done" & vbLf)
+        Dim doc = 編集.Document
+        Assert.Same(編集モードクラス.Python, 編集.編集モード)
+        Assert.Equal("Keyword02", 分類(doc, "def"))
+        Assert.Equal("Var07", 分類(doc, "f", 3))
+        Assert.Equal("Normal", 分類(doc, "(x):"))
+        Assert.Equal("Keyword02", 分類(doc, "return"))
+        Assert.Equal("Comment", 分類(doc, "# done"))
+        ' A '#' typed at the head of the line turns the whole line into a comment.
+        doc.Replace("#", 10, 10)
+        Assert.Equal("Comment", 分類(doc, "#    return x  # done"))
+        Assert.Equal("Keyword02", 分類(doc, "def"))
+    End Sub
+
+    <Fact>
+    Public Sub 保存すると拡張子の編集モードに変わり知らない拡張子はプレーンになる()
+        設定クラス.ロードする()
+        Dim 編集 As New 編集ボックス
+        編集.初期化する()
+        編集.新規に開始する()
+        編集.Document.Text = "x = 1 # c"
+        Assert.Same(編集モードクラス.既定の編集モード, 編集.編集モード)
+        Assert.Equal("Normal", 分類(編集.Document, "# c"))
+
+        Dim フォルダー = IO.Path.GetTempPath()
+        編集.ファイルに保存する(IO.Path.Combine(フォルダー, "保存.PY"))
+        Assert.Same(編集モードクラス.Python, 編集.編集モード)
+        Assert.Equal("Comment", 分類(編集.Document, "# c"))
+
+        編集.ファイルに保存する(IO.Path.Combine(フォルダー, "保存.py.不明"))
+        Assert.Same(編集モードクラス.既定の編集モード, 編集.編集モード)
+        Assert.Equal("Normal", 分類(編集.Document, "x = 1 # c"))
+    End Sub
+
+    <Fact>
+    Public Sub LaTeXの中のLuaはLuaとして色分けされる()
+        Dim 本文 = "\section{A} % c" & vbLf &
+                   "\directlua{local s = ""x"" -- n}" & vbLf &
+                   "\begin{luacode}" & vbLf & "if a then end" & vbLf & "\end{luacode}" & vbLf &
+                   "% \directlua{local t}" & vbLf
+        Dim doc = 開く("埋め込み.tex", 本文).Document
+        Assert.Equal("Literal06", 分類(doc, "\section"))
+        Assert.Equal("Comment", 分類(doc, "% c"))
+        Assert.Equal("Keyword02", 分類(doc, "local"))
+        Assert.Equal("Literal01", 分類(doc, """x"""))
+        Assert.Equal("Comment", 分類(doc, "-- n}"))
+        Assert.Equal("EscapeSequence", 分類(doc, "\begin{luacode}"))
+        Assert.Equal("Keyword02", 分類(doc, "then"))
+        ' Lua inside a LaTeX comment stays a comment.
+        Assert.Equal("Comment", 分類(doc, "% \directlua{local t}"))
+    End Sub
+
+    <Fact>
+    Public Sub ブロックコメントは同じ数の等号で閉じ閉じなければ終わりまで続く()
+        Dim doc = 開く("コメント.lua", "x --[==[ ]] ]==] y -- z" & vbLf & "w --[[ open" & vbLf & "end").Document
+        Assert.Equal("Comment", 分類(doc, "--[==[ ]] ]==]"))
+        Assert.Equal("Normal", 分類(doc, " y "))
+        Assert.Equal("Comment", 分類(doc, "-- z"))
+        Assert.Equal("Normal", 分類(doc, "w "))
+        Assert.Equal("Comment", 分類(doc, "--[[ open" & vbLf & "end"))
+    End Sub
+
+End Class
+
+''' <summary>Comment and uncomment the selected lines (F4, Ctrl+F4).</summary>
+Public Class 編集モードのコメントTests
+
+    <Fact>
+    Public Sub 選択した行をコメントにして解除すると元に戻る()
+        Dim 本文 = "def f(x):" & vbLf & "    # square" & vbLf & "    return x" & vbLf
+        Dim フォーム = 文書フォームを作る(本文)
+        Dim 編集 = 編集欄(フォーム)
+        編集.編集モード = 編集モードクラス.Python
+        ' From inside line 1 to the head of line 3: line 3 is left out.
+        編集.Document.SetSelection(4, 23)
+        CType(非公開(フォーム, "actコメントにする"), アクションクラス).実行する()
+        Assert.Equal("#def f(x):" & vbLf & "#    # square" & vbLf & "    return x" & vbLf, 編集.Document.Text)
+        Assert.Equal("#def f(x):" & vbLf & "#    # square", 編集.GetSelectedText())
+        CType(非公開(フォーム, "actコメントを解除する"), アクションクラス).実行する()
+        Assert.Equal(本文, 編集.Document.Text)
+    End Sub
+
+    <Fact>
+    Public Sub 囲む記号しかないモードは選択行を囲んで外す()
+        Dim 本文 = "<a>" & vbCrLf & "  <b/>" & vbCrLf & "<c/>"
+        Dim 編集 = 開く("囲む.xml", 本文)
+        編集.Document.SetSelection(1, 13)
+        編集.コメントにする()
+        Assert.Equal("<!--<a>" & vbCrLf & "  <b/>-->" & vbCrLf & "<c/>", 編集.Document.Text)
+        編集.コメントを解除する()
+        Assert.Equal(本文, 編集.Document.Text)
+    End Sub
+
+    <Fact>
+    Public Sub 記号のないモードではコメントの操作が使えない()
+        Dim フォーム = 文書フォームを作る("a")
+        Dim 編集 = 編集欄(フォーム)
+        Dim アイドル = Sub() GetType(CustomForm).GetMethod("アイドル状態になったイベントを発生させる", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(フォーム, {EventArgs.Empty})
+        アイドル()
+        Assert.False(CType(非公開(フォーム, "actコメントにする"), アクションクラス).Enabled)
+        編集.コメントにする()
+        Assert.Equal("a", 編集.Document.Text)
+        編集.編集モード = 編集モードクラス.tfm
+        アイドル()
+        Assert.True(CType(非公開(フォーム, "actコメントを解除する"), アクションクラス).Enabled)
+    End Sub
+
+End Class
+
+''' <summary>The edit-mode button in the status bar.</summary>
+Public Class 編集モードの選択Tests
+
+    <Fact>
+    Public Sub 状態バーのボタンで選ぶとすぐに色分けし直される()
+        Dim フォーム = 文書フォームを作る("# c")
+        Dim ボタン = CType(非公開(フォーム, "btn編集モード"), 編集モード選択ボタン)
+        Assert.Equal("プレーン", ボタン.Text)
+        ボタン.DropDownItems.Cast(Of 編集モードアイテム).Single(Function(項目) 項目.編集モード Is 編集モードクラス.Python).PerformClick()
+        Assert.Same(編集モードクラス.Python, 編集欄(フォーム).編集モード)
+        Assert.Equal("Python", ボタン.Text)
+        Assert.Equal("Comment", 分類(編集欄(フォーム).Document, "# c"))
+    End Sub
+
+End Class
+
+''' <summary>Mail addresses and URLs in the Mail and Markdown modes.</summary>
+Public Class 編集モードのリンクTests
+
+    <Fact>
+    Public Sub メールではアドレスとURLに印が付きほかのモードにすると消える()
+        Dim 編集 = 開く("リンク.eml", "See http://example.com/page now." & vbCrLf & "To user@example.org.")
+        Dim doc = 編集.Document
+        Dim URLの位置 = doc.Text.IndexOf("example.com")
+        Dim アドレスの位置 = doc.Text.IndexOf("user@")
+        Assert.Equal("http://example.com/page", doc.GetMarkedText(URLの位置, 編集ボックス.マークID型.URL))
+        Assert.Equal("user@example.org", doc.GetMarkedText(アドレスの位置, 編集ボックス.マークID型.メールアドレス))
+        編集.編集モード = 編集モードクラス.Plain
+        Assert.False(doc.IsMarked(URLの位置, 編集ボックス.マークID型.URL))
+        Assert.False(doc.IsMarked(アドレスの位置, 編集ボックス.マークID型.メールアドレス))
+    End Sub
+
+End Class
+
+''' <summary>Enter indents the new line as the mode's auto-indent says.</summary>
+Public Class 編集モードのオートインデントTests
+
+    <Fact>
+    Public Sub Enterで次の行をモードに合わせて字下げする()
+        Dim 編集 = 開く("字下げ.py", "  if x:")
+        Dim Enter = Sub() 編集.GetType().GetMethod("ProcessCmdKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(編集, {New Message(), Keys.Enter})
+        編集.Document.SetSelection(7, 7)
+        Dim 改行 = 編集.Document.EolCode
+        Enter()
+        Assert.Equal("  if x:" & 改行 & "  " & vbTab, 編集.Document.Text)
+        編集.編集モード = 編集モードクラス.Plain
+        Enter()
+        Assert.Equal("  if x:" & 改行 & "  " & vbTab & 改行, 編集.Document.Text)
+    End Sub
+
+End Class
