@@ -5,7 +5,7 @@ Imports TextEditor.文書
 ''' <summary>Edit boxes and document forms as the program builds them, and the classes they hold.</summary>
 Friend Module 編集モードテスト補助
 
-    Function 非公開(ByVal 対象 As Object, ByVal 名前 As String) As Object
+    Function 非公開メンバー(ByVal 対象 As Object, ByVal 名前 As String) As Object
         Dim 型 As Type = 対象.GetType()
         Dim 範囲 = BindingFlags.NonPublic Or BindingFlags.Instance
         Do Until 型 Is Nothing
@@ -22,7 +22,7 @@ Friend Module 編集モードテスト補助
     End Function
 
     ''' <summary>An edit box that has opened a file with this name and text.</summary>
-    Function 開く(ByVal ファイル名 As String, ByVal 本文 As String) As 編集ボックス
+    Function ファイルとして開く(ByVal ファイル名 As String, ByVal 本文 As String) As 編集ボックス
         設定クラス.ロードする()
         Dim パス = IO.Path.Combine(IO.Path.GetTempPath(), ファイル名)
         IO.File.WriteAllText(パス, 本文)
@@ -43,13 +43,13 @@ Friend Module 編集モードテスト補助
         End If
         Dim フォーム As New 文書フォーム
         フォーム.初期化する()
-        非公開(フォーム, "新規に開始する")
+        非公開メンバー(フォーム, "新規に開始する")
         編集欄(フォーム).Document.Text = 本文
         Return フォーム
     End Function
 
     Function 編集欄(ByVal フォーム As 文書フォーム) As 編集ボックス
-        Return CType(非公開(フォーム, "txt編集"), 編集ボックス)
+        Return CType(非公開メンバー(フォーム, "txt編集"), 編集ボックス)
     End Function
 
     ''' <summary>The classes of the characters of 部分 (its first occurrence from 位置), joined by ",".</summary>
@@ -65,7 +65,7 @@ Public Class 編集モードの色分けTests
 
     <Fact>
     Public Sub Pythonのファイルは開くと色分けされ編集のたびに分類し直される()
-        Dim 編集 = 開く("色分け.py", "def f(x):" & vbLf & "    return x  # done" & vbLf)
+        Dim 編集 = ファイルとして開く("色分け.py", "def f(x):" & vbLf & "    return x  # done" & vbLf)
         Dim doc = 編集.Document
         Assert.Same(編集モードクラス.Python, 編集.編集モード)
         Assert.Equal("Keyword02", 分類(doc, "def"))
@@ -105,7 +105,7 @@ Public Class 編集モードの色分けTests
                    "\directlua{local s = ""x"" -- n}" & vbLf &
                    "\begin{luacode}" & vbLf & "if a then end" & vbLf & "\end{luacode}" & vbLf &
                    "% \directlua{local t}" & vbLf
-        Dim doc = 開く("埋め込み.tex", 本文).Document
+        Dim doc = ファイルとして開く("埋め込み.tex", 本文).Document
         Assert.Equal("Literal06", 分類(doc, "\section"))
         Assert.Equal("Comment", 分類(doc, "% c"))
         Assert.Equal("Keyword02", 分類(doc, "local"))
@@ -119,7 +119,7 @@ Public Class 編集モードの色分けTests
 
     <Fact>
     Public Sub ブロックコメントは同じ数の等号で閉じ閉じなければ終わりまで続く()
-        Dim doc = 開く("コメント.lua", "x --[==[ ]] ]==] y -- z" & vbLf & "w --[[ open" & vbLf & "end").Document
+        Dim doc = ファイルとして開く("コメント.lua", "x --[==[ ]] ]==] y -- z" & vbLf & "w --[[ open" & vbLf & "end").Document
         Assert.Equal("Comment", 分類(doc, "--[==[ ]] ]==]"))
         Assert.Equal("Normal", 分類(doc, " y "))
         Assert.Equal("Comment", 分類(doc, "-- z"))
@@ -140,17 +140,17 @@ Public Class 編集モードのコメントTests
         編集.編集モード = 編集モードクラス.Python
         ' From inside line 1 to the head of line 3: line 3 is left out.
         編集.Document.SetSelection(4, 23)
-        CType(非公開(フォーム, "actコメントにする"), アクションクラス).実行する()
+        CType(非公開メンバー(フォーム, "actコメントにする"), アクションクラス).実行する()
         Assert.Equal("#def f(x):" & vbLf & "#    # square" & vbLf & "    return x" & vbLf, 編集.Document.Text)
         Assert.Equal("#def f(x):" & vbLf & "#    # square", 編集.GetSelectedText())
-        CType(非公開(フォーム, "actコメントを解除する"), アクションクラス).実行する()
+        CType(非公開メンバー(フォーム, "actコメントを解除する"), アクションクラス).実行する()
         Assert.Equal(本文, 編集.Document.Text)
     End Sub
 
     <Fact>
     Public Sub 囲む記号しかないモードは選択行を囲んで外す()
         Dim 本文 = "<a>" & vbCrLf & "  <b/>" & vbCrLf & "<c/>"
-        Dim 編集 = 開く("囲む.xml", 本文)
+        Dim 編集 = ファイルとして開く("囲む.xml", 本文)
         編集.Document.SetSelection(1, 13)
         編集.コメントにする()
         Assert.Equal("<!--<a>" & vbCrLf & "  <b/>-->" & vbCrLf & "<c/>", 編集.Document.Text)
@@ -164,12 +164,12 @@ Public Class 編集モードのコメントTests
         Dim 編集 = 編集欄(フォーム)
         Dim アイドル = Sub() GetType(CustomForm).GetMethod("アイドル状態になったイベントを発生させる", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(フォーム, {EventArgs.Empty})
         アイドル()
-        Assert.False(CType(非公開(フォーム, "actコメントにする"), アクションクラス).Enabled)
+        Assert.False(CType(非公開メンバー(フォーム, "actコメントにする"), アクションクラス).Enabled)
         編集.コメントにする()
         Assert.Equal("a", 編集.Document.Text)
         編集.編集モード = 編集モードクラス.tfm
         アイドル()
-        Assert.True(CType(非公開(フォーム, "actコメントを解除する"), アクションクラス).Enabled)
+        Assert.True(CType(非公開メンバー(フォーム, "actコメントを解除する"), アクションクラス).Enabled)
     End Sub
 
 End Class
@@ -180,7 +180,7 @@ Public Class 編集モードの選択Tests
     <Fact>
     Public Sub 状態バーのボタンで選ぶとすぐに色分けし直される()
         Dim フォーム = 文書フォームを作る("# c")
-        Dim ボタン = CType(非公開(フォーム, "btn編集モード"), 編集モード選択ボタン)
+        Dim ボタン = CType(非公開メンバー(フォーム, "btn編集モード"), 編集モード選択ボタン)
         Assert.Equal("プレーン", ボタン.Text)
         ボタン.DropDownItems.Cast(Of 編集モードアイテム).Single(Function(項目) 項目.編集モード Is 編集モードクラス.Python).PerformClick()
         Assert.Same(編集モードクラス.Python, 編集欄(フォーム).編集モード)
@@ -195,7 +195,7 @@ Public Class 編集モードのリンクTests
 
     <Fact>
     Public Sub メールではアドレスとURLに印が付きほかのモードにすると消える()
-        Dim 編集 = 開く("リンク.eml", "See http://example.com/page now." & vbCrLf & "To user@example.org.")
+        Dim 編集 = ファイルとして開く("リンク.eml", "See http://example.com/page now." & vbCrLf & "To user@example.org.")
         Dim doc = 編集.Document
         Dim URLの位置 = doc.Text.IndexOf("example.com")
         Dim アドレスの位置 = doc.Text.IndexOf("user@")
@@ -213,7 +213,7 @@ Public Class 編集モードのオートインデントTests
 
     <Fact>
     Public Sub Enterで次の行をモードに合わせて字下げする()
-        Dim 編集 = 開く("字下げ.py", "  if x:")
+        Dim 編集 = ファイルとして開く("字下げ.py", "  if x:")
         Dim Enter = Sub() 編集.GetType().GetMethod("ProcessCmdKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(編集, {New Message(), Keys.Enter})
         編集.Document.SetSelection(7, 7)
         Dim 改行 = 編集.Document.EolCode
