@@ -199,11 +199,11 @@ Public Class 編集モードのリンクTests
         Dim doc = 編集.Document
         Dim URLの位置 = doc.Text.IndexOf("example.com")
         Dim アドレスの位置 = doc.Text.IndexOf("user@")
-        Assert.Equal("http://example.com/page", doc.GetMarkedText(URLの位置, 編集ボックス.マークID型.URL))
-        Assert.Equal("user@example.org", doc.GetMarkedText(アドレスの位置, 編集ボックス.マークID型.メールアドレス))
+        Assert.Equal("http://example.com/page", doc.GetMarkedText(URLの位置, 文書.編集ボックス.マークID型.URL))
+        Assert.Equal("user@example.org", doc.GetMarkedText(アドレスの位置, 文書.編集ボックス.マークID型.メールアドレス))
         編集.編集モード = 編集モードクラス.Plain
-        Assert.False(doc.IsMarked(URLの位置, 編集ボックス.マークID型.URL))
-        Assert.False(doc.IsMarked(アドレスの位置, 編集ボックス.マークID型.メールアドレス))
+        Assert.False(doc.IsMarked(URLの位置, 文書.編集ボックス.マークID型.URL))
+        Assert.False(doc.IsMarked(アドレスの位置, 文書.編集ボックス.マークID型.メールアドレス))
     End Sub
 
 End Class
