@@ -68,7 +68,8 @@ Public Class 印刷ダイアログ
         Me.プレビューを更新する()
     End Sub
 
-    Private Sub 印刷ダイアログ_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+    ' Also on hiding: Mono closes no owned form when its owner closes.
+    Private Sub 印刷ダイアログ_FormClosed(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.FormClosed, Me.隠れた
 
         設定クラス.データ.印刷ダイアログ_Location = Me.Location
         設定クラス.データ.印刷ダイアログ_Size = Me.Size
@@ -195,6 +196,8 @@ Public Class 印刷ダイアログ
                 Me.印刷ドキュメント = New PrintDocument
                 ' PrintRange, FromPage and ToPage come from the user's choices in the dialog.
                 Me.印刷ドキュメント.PrinterSettings = ダイアログ.PrinterSettings
+                ' Mono's PrinterSettings setter keeps the document's own page settings.
+                Me.印刷ドキュメント.DefaultPageSettings = ダイアログ.PrinterSettings.DefaultPageSettings
                 Me.印刷ドキュメント.DocumentName = Path.GetFileName(Me.txt編集.現在のファイルのフルパス名) & " - " & My.Application.Info.Title
                 ' This flag makes PrintPage offset drawing by the printer's hard margins.
                 Me.プレビューか = False
