@@ -68,8 +68,7 @@ Public Class 印刷ダイアログ
         Me.プレビューを更新する()
     End Sub
 
-    ' Also on hiding: Mono closes no owned form when its owner closes.
-    Private Sub 印刷ダイアログ_FormClosed(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.FormClosed, Me.隠れた
+    Private Sub 印刷ダイアログ_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
 
         設定クラス.データ.印刷ダイアログ_Location = Me.Location
         設定クラス.データ.印刷ダイアログ_Size = Me.Size
