@@ -195,6 +195,8 @@ Public Class 印刷ダイアログ
                 Me.印刷ドキュメント = New PrintDocument
                 ' PrintRange, FromPage and ToPage come from the user's choices in the dialog.
                 Me.印刷ドキュメント.PrinterSettings = ダイアログ.PrinterSettings
+                ' Mono's PrinterSettings setter keeps the document's own page settings.
+                Me.印刷ドキュメント.DefaultPageSettings = ダイアログ.PrinterSettings.DefaultPageSettings
                 Me.印刷ドキュメント.DocumentName = Path.GetFileName(Me.txt編集.現在のファイルのフルパス名) & " - " & My.Application.Info.Title
                 ' This flag makes PrintPage offset drawing by the printer's hard margins.
                 Me.プレビューか = False
