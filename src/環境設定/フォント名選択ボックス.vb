@@ -28,6 +28,12 @@ Public Class フォント名選択ボックス
                     Return
                 End If
             Next
+            ' With nothing selected yet and the name not installed (Meiryo UI on Linux), the family
+            ' the system draws that name with is selected.
+            If SelectedItem Is Nothing Then
+                Dim 代わりのフォント名 = New Font(値, 10).FontFamily.Name
+                SelectedItem = Items.Cast(Of 項目)().FirstOrDefault(Function(一つの項目) 一つの項目.値 = 代わりのフォント名)
+            End If
         End Set
     End Property
 

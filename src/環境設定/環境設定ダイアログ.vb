@@ -76,11 +76,7 @@ Public Class 環境設定ダイアログ
     ''' </summary>
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
 
-        ' A stored font that is not installed (Meiryo UI off Windows) leaves the box with no
-        ' selection, and reading it would throw: the stored name is then kept.
-        If cboフォント名.SelectedItem IsNot Nothing Then
-            設定クラス.データ.フォント名 = cboフォント名.選択されたフォント名
-        End If
+        設定クラス.データ.フォント名 = cboフォント名.選択されたフォント名
         設定クラス.データ.フォントの初期サイズ = cboフォントサイズ.選択されたフォントサイズ
         設定クラス.データ.タブ幅 = updタブ幅.選択された値
         設定クラス.データ.行間 = upd行間.選択された値
