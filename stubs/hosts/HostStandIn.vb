@@ -6,7 +6,9 @@
 Module HostStandIn
 
     Function Main(ByVal 引数() As String) As Integer
-        Dim 名前 As String = IO.Path.GetFileName(Environment.GetCommandLineArgs()(0))
+        ' The scripts named after the hosts pass the name they were started under.
+        Dim 名前 As String = Environment.GetEnvironmentVariable("HOST_STANDIN_NAME")
+        If String.IsNullOrEmpty(名前) Then 名前 = IO.Path.GetFileName(Environment.GetCommandLineArgs()(0))
         Dim 行 As String = 名前 & " " & String.Join(" ", 引数)
         Console.WriteLine(行)
         Dim ログ As String = Environment.GetEnvironmentVariable("HOST_STANDIN_LOG")
