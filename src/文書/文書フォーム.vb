@@ -922,9 +922,9 @@ Public Class 文書フォーム
         ' Copy and Select All act on whichever box has focus. With focus elsewhere they do
         ' nothing, while cut, paste and delete always target the editor.
         Select Case True
-            Case (Me.ActiveControl Is txt編集)
+            Case (splエディター.ActiveControl Is txt編集)
                 txt編集.Copy()
-            Case (Me.ActiveControl Is txt出力)
+            Case (splエディター.ActiveControl Is txt出力)
                 txt出力.Copy()
         End Select
     End Sub
@@ -943,9 +943,9 @@ Public Class 文書フォーム
 
     Private Sub actすべて選択_Execute(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles actすべて選択.Execute
         Select Case True
-            Case (Me.ActiveControl Is txt編集)
+            Case (splエディター.ActiveControl Is txt編集)
                 txt編集.SelectAll()
-            Case (Me.ActiveControl Is txt出力)
+            Case (splエディター.ActiveControl Is txt出力)
                 txt出力.SelectAll()
         End Select
     End Sub
