@@ -71,6 +71,7 @@ Public MustInherit Class 分析テスト基底
         End If
         Dim フォーム As New 文書フォーム
         フォーム.初期化する()
+        フォーム.表示する("")
         CType(非公開(フォーム, "txt編集"), 編集ボックス).Document.Text = 本文
         CType(非公開(フォーム, アクション名), アクションクラス).実行する()
         Return フォーム

@@ -37,6 +37,7 @@ Friend Module 検索テスト補助
         End If
         Dim フォーム As New 文書フォーム
         フォーム.初期化する()
+        フォーム.表示する("")
         Dim 編集 = 編集ボックス(フォーム)
         編集.Document.Text = 本文
         編集.Document.SetSelection(開始, 終了)
