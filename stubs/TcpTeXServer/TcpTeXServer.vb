@@ -24,7 +24,6 @@
 '     "P"  the PDF file's bytes; absent when no PDF was made.
 '     "E"  end of the reply, empty payload; the server then closes the connection.
 
-Imports System.Diagnostics
 Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
