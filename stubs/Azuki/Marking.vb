@@ -1,17 +1,16 @@
 ' Stand-in for Sgry.Azuki.Marking and Sgry.Azuki.MarkingInfo (Azuki text editor library): the
-' table of marking IDs, each with a name and the mouse cursor shown over text marked with it.
+' table of marking IDs, each with the mouse cursor shown over text marked with it (the name given
+' is not kept).
 
 Namespace Sgry.Azuki
 
     Public Class MarkingInfo
         Friend ReadOnly ID As Integer
-        Friend ReadOnly Name As String
         ''' <summary>Nothing when the default (I-beam) cursor is shown.</summary>
         Friend ReadOnly MouseCursor As MouseCursor?
 
         Public Sub New(ByVal id As Integer, ByVal name As String)
             Me.ID = id
-            Me.Name = name
         End Sub
 
         Public Sub New(ByVal id As Integer, ByVal name As String, ByVal cursor As MouseCursor)

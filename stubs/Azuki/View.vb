@@ -1,6 +1,6 @@
 ' Stand-in for the view of Sgry.Azuki (Azuki text editor library), with its colour scheme: the
 ' display settings of one AzukiControl. The stand-in control applies the font (and zoom) to its
-' text box and keeps the other settings without drawing them.
+' text box; it draws none of the other settings.
 
 Namespace Sgry.Azuki
 
@@ -76,12 +76,11 @@ Namespace Sgry.Azuki
         End Sub
     End Class
 
-    ''' <summary>The colours of a view (kept, not drawn by the stand-in control).</summary>
+    ''' <summary>
+    ''' The colours of a view. The stand-in control draws none of them: the colour properties are
+    ''' kept, and the class colours and marking decorations are accepted and dropped.
+    ''' </summary>
     Public Class ColorScheme
-        Private ReadOnly foreColors As New Dictionary(Of CharClass, Color)
-        Private ReadOnly backColors As New Dictionary(Of CharClass, Color)
-        Private ReadOnly markingDecorations As New Dictionary(Of Integer, TextDecoration)
-
         Public Property BackColor() As Color
         Public Property CleanedLineBar() As Color
         Public Property DirtyLineBar() As Color
@@ -99,13 +98,10 @@ Namespace Sgry.Azuki
 
         ''' <summary>Sets the colours of one character class.</summary>
         Public Sub SetColor(ByVal klass As CharClass, ByVal fore As Color, ByVal back As Color)
-            foreColors(klass) = fore
-            backColors(klass) = back
         End Sub
 
         ''' <summary>Sets how the text marked with a marking ID is decorated.</summary>
         Public Sub SetMarkingDecoration(ByVal markingID As Integer, ByVal decoration As TextDecoration)
-            markingDecorations(markingID) = decoration
         End Sub
     End Class
 

@@ -2,8 +2,8 @@
 ' text itself; this stand-in is a multiline TextBox that shows its Document. Typing, clipboard
 ' and selection in the text box are carried into the Document, and every change of the Document
 ' (Replace, Text, undo) is carried into the text box. Colours, marks, line numbers, the ruler and
-' the white-space glyphs are kept as settings but not drawn; the font, zoom and word wrap are
-' applied.
+' the white-space glyphs are not drawn (their switches are kept, the colours of character classes
+' and marks are dropped); the font, zoom and word wrap are applied.
 
 Namespace Sgry.Azuki.WinForms
 
