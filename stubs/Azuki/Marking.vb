@@ -29,17 +29,13 @@ Namespace Sgry.Azuki
         Public Shared Sub Register(ByVal info As MarkingInfo)
             If info Is Nothing Then Throw New ArgumentNullException("info")
             If info.ID < 0 OrElse MaxID < info.ID Then Throw New ArgumentOutOfRangeException("info", "A marking ID must be from 0 to " & MaxID & ".")
-            SyncLock infos
-                infos(info.ID) = info
-            End SyncLock
+            infos(info.ID) = info
         End Sub
 
         Friend Shared Function GetMarkingInfo(ByVal id As Integer) As MarkingInfo
-            SyncLock infos
-                Dim info As MarkingInfo = Nothing
-                infos.TryGetValue(id, info)
-                Return info
-            End SyncLock
+            Dim info As MarkingInfo = Nothing
+            infos.TryGetValue(id, info)
+            Return info
         End Function
     End Class
 
