@@ -169,8 +169,8 @@ Namespace Sgry.Azuki
 
         ''' <summary>Puts the anchor and the caret. Does not scroll.</summary>
         Public Sub SetSelection(ByVal anchor As Integer, ByVal caret As Integer)
-            If anchor < 0 OrElse _text.Length < anchor Then Throw New ArgumentOutOfRangeException("anchor")
-            If caret < 0 OrElse _text.Length < caret Then Throw New ArgumentOutOfRangeException("caret")
+            CheckRange(anchor, anchor)
+            CheckRange(caret, caret)
             _anchor = anchor
             _caret = caret
             RaiseEvent SelectionChanged(Me, EventArgs.Empty)
@@ -308,19 +308,12 @@ Namespace Sgry.Azuki
 #End Region
 
 #Region "Search"
-        ''' <summary>The first match starting at or after start, or Nothing. The regex sees the whole text.</summary>
+        ''' <summary>
+        ''' The first match starting at or after start, or Nothing. The regex sees the whole text.
+        ''' </summary>
         Public Function FindNext(ByVal regex As Regex, ByVal start As Integer) As SearchResult
             If regex Is Nothing Then Throw New ArgumentNullException("regex")
-            If start < 0 OrElse _text.Length < start Then Throw New ArgumentOutOfRangeException("start")
-            If regex.RightToLeft Then
-                ' A right-to-left regex scans leftward from where it starts, so the matches are
-                ' collected and the first one at or after start is taken.
-                Dim found As Match = Nothing
-                For Each m As Match In regex.Matches(_text)
-                    If start <= m.Index Then found = m
-                Next
-                Return If(found Is Nothing, Nothing, New SearchResult(found))
-            End If
+            CheckRange(start, start)
             Dim match As Match = regex.Match(_text, start)
             Return If(match.Success, New SearchResult(match), Nothing)
         End Function
@@ -328,27 +321,17 @@ Namespace Sgry.Azuki
         ''' <summary>A literal (ordinal) search from start, or Nothing.</summary>
         Public Function FindNext(ByVal value As String, ByVal start As Integer) As SearchResult
             If value Is Nothing Then Throw New ArgumentNullException("value")
-            If start < 0 OrElse _text.Length < start Then Throw New ArgumentOutOfRangeException("start")
+            CheckRange(start, start)
             Dim i As Integer = _text.IndexOf(value, start, StringComparison.Ordinal)
             Return If(i < 0, Nothing, New SearchResult(i, i + value.Length))
         End Function
 
-        ''' <summary>The nearest match ending at or before start, or Nothing.</summary>
+        ''' <summary>
+        ''' The nearest match ending at or before start, or Nothing. The callers' regex has
+        ''' RightToLeft, so the search FindNext makes scans leftward from start.
+        ''' </summary>
         Public Function FindPrev(ByVal regex As Regex, ByVal start As Integer) As SearchResult
-            If regex Is Nothing Then Throw New ArgumentNullException("regex")
-            If start < 0 OrElse _text.Length < start Then Throw New ArgumentOutOfRangeException("start")
-            If regex.RightToLeft Then
-                ' A right-to-left regex started at start scans leftward, so its match ends at or
-                ' before start.
-                Dim match As Match = regex.Match(_text, start)
-                Return If(match.Success, New SearchResult(match), Nothing)
-            End If
-            Dim found As Match = Nothing
-            For Each m As Match In regex.Matches(_text)
-                If start < m.Index + m.Length Then Exit For
-                found = m
-            Next
-            Return If(found Is Nothing, Nothing, New SearchResult(found))
+            Return FindNext(regex, start)
         End Function
 #End Region
 
