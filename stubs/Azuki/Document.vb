@@ -343,13 +343,7 @@ Namespace Sgry.Azuki
             End Get
             Set(ByVal value As IHighlighter)
                 _highlighter = value
-                If value Is Nothing Then
-                    For i As Integer = 0 To classes.Count - 1
-                        classes(i) = CharClass.Normal
-                    Next
-                Else
-                    value.Highlight(Me)
-                End If
+                If value IsNot Nothing Then value.Highlight(Me)
             End Set
         End Property
 
