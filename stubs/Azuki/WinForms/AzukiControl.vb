@@ -143,16 +143,12 @@ Namespace Sgry.Azuki.WinForms
             length = MyBase.SelectedText.Length
             Dim begin As Integer = Math.Min(start, _document.Length)
             Dim [end] As Integer = Math.Min(start + length, _document.Length)
-            Dim anchor, caret As Integer
-            If begin = [end] OrElse begin = _document.AnchorIndex Then
-                anchor = begin
-                caret = [end]
-            ElseIf [end] = _document.AnchorIndex Then
+            ' A selection whose end is the anchor (and its begin not) was made leftward.
+            Dim anchor As Integer = begin
+            Dim caret As Integer = [end]
+            If begin <> [end] AndAlso begin <> _document.AnchorIndex AndAlso [end] = _document.AnchorIndex Then
                 anchor = [end]
                 caret = begin
-            Else
-                anchor = begin
-                caret = [end]
             End If
             If anchor = _document.AnchorIndex AndAlso caret = _document.CaretIndex Then Return
             applyingControl = True
