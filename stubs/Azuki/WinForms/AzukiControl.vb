@@ -474,14 +474,11 @@ Namespace Sgry.Azuki.WinForms
             End Set
         End Property
 
-        ''' <summary>The dirt bar switch of the view.</summary>
-        Public Property ShowsDirtBar() As Boolean
+        ''' <summary>The dirt bar switch of the view (set through View.ShowsDirtBar).</summary>
+        Public ReadOnly Property ShowsDirtBar() As Boolean
             Get
                 Return _view.ShowsDirtBar
             End Get
-            Set(ByVal value As Boolean)
-                _view.ShowsDirtBar = value
-            End Set
         End Property
 
         ' Settings kept but not drawn by the text box.
