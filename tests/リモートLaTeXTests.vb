@@ -37,7 +37,7 @@ Public Class リモートLaTeXTests
         設定クラス.ロードする()
         ' The server stand-in is built by stubs/TcpTeXServer/TcpTeXServer.vbproj into the same configuration folder.
         Dim 出力先 = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar)
-        Dim exe = Path.GetFullPath(Path.Combine(出力先, "..", "..", "..", "..", "stubs", "TcpTeXServer", "bin", Path.GetFileName(Path.GetDirectoryName(出力先)), "net48", "TcpTeXServer.exe"))
+        Dim exe = stubsのパス("TcpTeXServer", "bin", Path.GetFileName(Path.GetDirectoryName(出力先)), "net48", "TcpTeXServer.exe")
         Assert.True(File.Exists(exe), exe & " is missing: build stubs/TcpTeXServer/TcpTeXServer.vbproj first")
         Dim l As New TcpListener(IPAddress.Loopback, 0) : l.Start()
         Dim ポート = CType(l.LocalEndpoint, IPEndPoint).Port : l.Stop()

@@ -44,36 +44,11 @@ Public MustInherit Class 分析テスト基底
         End Get
     End Property
 
-    Protected Shared Function 非公開(ByVal 対象 As Object, ByVal 名前 As String) As Object
-        Dim 型 As Type = 対象.GetType()
-        Do Until 型 Is Nothing
-            Dim f = 型.GetField(名前, BindingFlags.NonPublic Or BindingFlags.Instance)
-            If f IsNot Nothing Then Return f.GetValue(対象)
-            ' A WithEvents field is a property over a hidden field.
-            Dim p = 型.GetProperty(名前, BindingFlags.NonPublic Or BindingFlags.Instance)
-            If p IsNot Nothing Then Return p.GetValue(対象)
-            型 = 型.BaseType
-        Loop
-        Throw New MissingMemberException(名前)
-    End Function
-
-    Protected Shared Sub 押す(ByVal 対象 As Object, ByVal ボタン名 As String)
-        CType(非公開(対象, ボタン名), Button).PerformClick()
-    End Sub
-
     ''' <summary>A 文書フォーム as 文書フォーム管理クラス builds it, holding 本文, with one menu command run.</summary>
     Protected Shared Function 文書で実行する(ByVal 本文 As String, ByVal アクション名 As String) As 文書フォーム
-        ' The images are read beside the executable, here the test host: the forms get none.
-        Dim 画像の辞書 = GetType(画像クラス).GetField("画像の辞書", BindingFlags.NonPublic Or BindingFlags.Static)
-        If 画像の辞書.GetValue(Nothing) Is Nothing Then
-            画像の辞書.SetValue(Nothing, [Enum].GetValues(GetType(画像クラス.サイズ型)).Cast(Of 画像クラス.サイズ型).
-                                  ToDictionary(Function(サイズ) サイズ, Function(サイズ) New Dictionary(Of String, Image)))
-        End If
-        Dim フォーム As New 文書フォーム
-        フォーム.初期化する()
-        フォーム.表示する("")
-        CType(非公開(フォーム, "txt編集"), 編集ボックス).Document.Text = 本文
-        CType(非公開(フォーム, アクション名), アクションクラス).実行する()
+        Dim フォーム = 文書フォームを作る("")
+        編集欄(フォーム).Document.Text = 本文
+        実行する(フォーム, アクション名)
         Return フォーム
     End Function
 
@@ -91,7 +66,7 @@ Public Class 学年別漢字チェックTests
     Public Sub 小1では中学の漢字だけを個数とともに挙げ印を付けて選ぶ()
         Using フォーム = 文書で実行する("山に鬱。鬱の字。", "act漢字チェック")
             Dim ダイアログ = 非公開(フォーム, "dlg漢字チェック")
-            Dim 文書 = CType(非公開(フォーム, "txt編集"), 編集ボックス).Document
+            Dim 文書 = 編集欄(フォーム).Document
             Dim リスト = CType(非公開(ダイアログ, "lsv漢字"), 漢字チェックリスト)
             CType(非公開(ダイアログ, "cbo学年"), 学年選択ボックス).選択された学年 = 学年クラス.小1
             押す(ダイアログ, "btn更新")
@@ -99,7 +74,7 @@ Public Class 学年別漢字チェックTests
             Assert.True(文書.IsMarked(4, 1))
             Assert.False(文書.IsMarked(0, 1))
             リスト.Items(0).Selected = True
-            GetType(漢字チェックリスト).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(リスト, {EventArgs.Empty})
+            非公開を呼ぶ(リスト, "OnDoubleClick", EventArgs.Empty)
             Dim 開始, 終了 As Integer
             文書.GetSelection(開始, 終了)
             Assert.Equal("2-3", 開始 & "-" & 終了)

@@ -1,6 +1,5 @@
 Imports System.Drawing.Printing
 Imports System.IO
-Imports System.Reflection
 Imports TextEditor.印刷
 
 ''' <summary>
@@ -8,27 +7,6 @@ Imports TextEditor.印刷
 ''' The printer is the CUPS queue "PDF" that .ci/cups sets up (A4; cups-pdf writes to ~/PDF).
 ''' </summary>
 Public Class 印刷Tests
-
-    Private Const 全て As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
-
-    Private Shared Function 取得(ByVal 対象 As Object, ByVal 名前 As String) As Object
-        Dim 種類 = 対象.GetType()
-        Do
-            Dim p = 種類.GetProperty(名前, 全て Or BindingFlags.DeclaredOnly)
-            If p IsNot Nothing Then Return p.GetValue(対象)
-            Dim f = 種類.GetField(名前, 全て Or BindingFlags.DeclaredOnly)
-            If f IsNot Nothing Then Return f.GetValue(対象)
-            種類 = 種類.BaseType
-        Loop
-    End Function
-
-    Private Shared Function 呼ぶ(ByVal 対象 As Object, ByVal 名前 As String, ByVal ParamArray 引数() As Object) As Object
-        Dim 種類 = 対象.GetType()
-        Do Until 種類.GetMethod(名前, 全て Or BindingFlags.DeclaredOnly) IsNot Nothing
-            種類 = 種類.BaseType
-        Loop
-        Return 種類.GetMethod(名前, 全て Or BindingFlags.DeclaredOnly).Invoke(対象, 引数)
-    End Function
 
     ''' <summary>Opens the dialog as 文書フォーム does, on an editor holding テキスト.</summary>
     Private Shared Function 開く(ByVal テキスト As String, Optional ByVal 選択開始 As Integer = 0, Optional ByVal 選択終了 As Integer = 0) As 印刷ダイアログ
@@ -63,18 +41,18 @@ Public Class 印刷Tests
 
     ''' <summary>Asks the page control for a page and returns the page the preview settled on.</summary>
     Private Shared Function ページを要求する(ByVal ダイアログ As 印刷ダイアログ, ByVal ページ番号 As Integer) As Integer
-        Dim プレビュー = CType(取得(ダイアログ, "prvプレビュー"), Control)
+        Dim プレビュー = 非公開(Of Control)(ダイアログ, "prvプレビュー")
         プレビュー.Refresh()
         Application.DoEvents()
-        Dim ページ = CType(取得(ダイアログ, "cntページ番号"), ページ番号コントロール)
+        Dim ページ = 非公開(Of ページ番号コントロール)(ダイアログ, "cntページ番号")
         ページ.ページ番号 = ページ番号
-        呼ぶ(ページ, "ページ番号の変更が要求されたイベントを発生させる")
+        非公開を呼ぶ(ページ, "ページ番号の変更が要求されたイベントを発生させる")
         Return ページ.ページ番号
     End Function
 
     ''' <summary>Runs the dialog's current document through a preview controller and counts the pages.</summary>
     Private Shared Function ページ数(ByVal ダイアログ As 印刷ダイアログ, Optional ByVal 範囲 As PrintRange = PrintRange.AllPages, Optional ByVal 開始 As Integer = 0, Optional ByVal 終了 As Integer = 0) As Integer
-        Dim ドキュメント = CType(取得(ダイアログ, "印刷ドキュメント"), PrintDocument)
+        Dim ドキュメント = 非公開(Of PrintDocument)(ダイアログ, "印刷ドキュメント")
         ドキュメント.PrinterSettings.PrintRange = 範囲
         ドキュメント.PrinterSettings.FromPage = 開始
         ドキュメント.PrinterSettings.ToPage = 終了
@@ -89,15 +67,15 @@ Public Class 印刷Tests
         三行ずつにする()
         Dim ダイアログ = 開く("一" & vbCrLf & "二" & vbCrLf & "三" & vbCrLf & "四" & vbCrLf & "五")
         Try
-            Assert.Equal("PDF", CType(取得(ダイアログ, "cboプリンター"), プリンター選択ボックス).選択されたプリンター名)
+            Assert.Equal("PDF", 非公開(Of プリンター選択ボックス)(ダイアログ, "cboプリンター").選択されたプリンター名)
             Assert.Equal(2, ページを要求する(ダイアログ, 2))
             Assert.Equal(2, ページを要求する(ダイアログ, 99))
 
             ' 18 mm top and bottom leave room for all five lines on one page.
             For Each 名前 In {"txt上余白", "txt下余白"}
-                Dim 余白 = CType(取得(ダイアログ, 名前), 整数入力ボックス)
+                Dim 余白 = 非公開(Of 整数入力ボックス)(ダイアログ, 名前)
                 余白.入力された整数値 = 18
-                呼ぶ(余白, "テキストの変更が確定されたイベントを発生させる")
+                非公開を呼ぶ(余白, "テキストの変更が確定されたイベントを発生させる")
             Next
             Assert.Equal(1, ページを要求する(ダイアログ, 99))
         Finally
@@ -115,7 +93,7 @@ Public Class 印刷Tests
         Dim 前からのファイル = If(Directory.Exists(出力先), Directory.GetFiles(出力先, "*.pdf"), New String() {})
         Dim ダイアログ = 開く("選ばない行" & vbCrLf & "選んだ行" & vbCrLf & "選ばない行", 7, 11)
         Try
-            Assert.True(CType(取得(ダイアログ, "chk選択した範囲のみ"), CheckBox).Checked)
+            Assert.True(非公開(Of CheckBox)(ダイアログ, "chk選択した範囲のみ").Checked)
 
             ' The print dialog is answered with OK as soon as it shows.
             Dim タイマー As New Timer With {.Interval = 200}
@@ -128,7 +106,7 @@ Public Class 印刷Tests
                                         Next
                                     End Sub
             タイマー.Start()
-            呼ぶ(ダイアログ, "btn印刷する_Click", Nothing, EventArgs.Empty)
+            非公開を呼ぶ(ダイアログ, "btn印刷する_Click", Nothing, EventArgs.Empty)
             タイマー.Dispose()
         Finally
             ダイアログ.Owner.Close()
@@ -153,17 +131,17 @@ Public Class 印刷Tests
     Public Sub 閉じて開き直すと選んだ値が戻る()
         三行ずつにする()
         Dim ダイアログ = 開く("本文")
-        CType(取得(ダイアログ, "txt左余白"), 整数入力ボックス).入力された整数値 = 25
-        CType(取得(ダイアログ, "txt行間"), 整数入力ボックス).入力された整数値 = 6
-        CType(取得(ダイアログ, "cbo用紙の向き"), 用紙の向き選択ボックス).選択された用紙の向き = False
+        非公開(Of 整数入力ボックス)(ダイアログ, "txt左余白").入力された整数値 = 25
+        非公開(Of 整数入力ボックス)(ダイアログ, "txt行間").入力された整数値 = 6
+        非公開(Of 用紙の向き選択ボックス)(ダイアログ, "cbo用紙の向き").選択された用紙の向き = False
         ダイアログ.Close()
         ダイアログ.Owner.Close()
 
         Dim 開き直した = 開く("本文")
         Try
-            Assert.Equal(25, CType(取得(開き直した, "txt左余白"), 整数入力ボックス).入力された整数値)
-            Assert.Equal(6, CType(取得(開き直した, "txt行間"), 整数入力ボックス).入力された整数値)
-            Assert.False(CType(取得(開き直した, "cbo用紙の向き"), 用紙の向き選択ボックス).選択された用紙の向き)
+            Assert.Equal(25, 非公開(Of 整数入力ボックス)(開き直した, "txt左余白").入力された整数値)
+            Assert.Equal(6, 非公開(Of 整数入力ボックス)(開き直した, "txt行間").入力された整数値)
+            Assert.False(非公開(Of 用紙の向き選択ボックス)(開き直した, "cbo用紙の向き").選択された用紙の向き)
         Finally
             開き直した.Owner.Close()
         End Try
@@ -176,7 +154,7 @@ Public Class 印刷Tests
         Try
             ' A single line of text spreads over two pages only when wrapped.
             Assert.True(ページ数(ダイアログ) > 1)
-            Assert.Equal(200, CInt(取得(ダイアログ, "現在の文字位置")))
+            Assert.Equal(200, CInt(非公開(ダイアログ, "現在の文字位置")))
         Finally
             ダイアログ.Owner.Close()
         End Try
@@ -189,7 +167,7 @@ Public Class 印刷Tests
         Try
             Assert.Equal(1, ページ数(ダイアログ, PrintRange.SomePages, 2, 2))
             ' Page 2 ends after "6" and its line feed.
-            Assert.Equal(12, CInt(取得(ダイアログ, "現在の文字位置")))
+            Assert.Equal(12, CInt(非公開(ダイアログ, "現在の文字位置")))
         Finally
             ダイアログ.Owner.Close()
         End Try

@@ -1,20 +1,13 @@
 Imports System.IO
-Imports System.Reflection
 Imports Microsoft.Win32
 Imports TextEditor.文書
 
-''' <summary>What the run tests share: settings with this machine's commands, a document form, F5, message pumping.</summary>
+''' <summary>What the run tests share: settings with this machine's commands, F5, a runner called directly.</summary>
 Friend NotInheritable Class 実行テスト補助
 
     ''' <summary>Loads the settings and points the commands at the Debian programs .ci/run installs.</summary>
     Shared Function 用意する() As String
         設定クラス.ロードする()
-        ' 画像クラス.初期化する reads the images beside Application.ExecutablePath, here the test host's:
-        ' the forms get no images instead.
-        Dim 画像 = GetType(画像クラス).GetField("画像の辞書", BindingFlags.Static Or BindingFlags.NonPublic)
-        If 画像.GetValue(Nothing) Is Nothing Then
-            画像.SetValue(Nothing, [Enum].GetValues(GetType(画像クラス.サイズ型)).Cast(Of 画像クラス.サイズ型)().ToDictionary(Function(s) s, Function(s) New Dictionary(Of String, Image)))
-        End If
         With 設定クラス.データ
             .Pythonの命令 = "python3"
             .CSharpの命令 = "mcs"
@@ -31,40 +24,13 @@ Friend NotInheritable Class 実行テスト補助
         Return フォルダー
     End Function
 
-    Shared Function メンバー(対象 As Object, 名前 As String) As Object
-        Const 範囲 = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
-        Dim p = 対象.GetType().GetProperty(名前, 範囲)
-        If p IsNot Nothing Then Return p.GetValue(対象)
-        Return 対象.GetType().GetField(名前, 範囲).GetValue(対象)
-    End Function
-
-    ''' <summary>Opens the file (or a new document for "") in a document form as the program does.</summary>
-    Shared Function 開く(ファイル As String) As 文書フォーム
-        Dim フォーム As New 文書フォーム()
-        フォーム.初期化する()
-        フォーム.表示する(ファイル)
-        Application.DoEvents()
-        Return フォーム
-    End Function
-
     Shared Function 出力(フォーム As 文書フォーム) As String
-        Return CType(メンバー(フォーム, "txt出力"), 出力ボックス).Text
-    End Function
-
-    ''' <summary>Pumps messages until the condition holds or the deadline passes.</summary>
-    Shared Function 待つ(条件 As Func(Of Boolean), 秒 As Integer) As Boolean
-        Dim 期限 = DateTime.Now.AddSeconds(秒)
-        Do Until 条件()
-            If DateTime.Now > 期限 Then Return False
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-        Return True
+        Return 非公開(Of 出力ボックス)(フォーム, "txt出力").Text
     End Function
 
     ''' <summary>F5: runs the form's action and pumps until the runner has reported its end.</summary>
     Shared Function 実行して待つ(フォーム As 文書フォーム, Optional 秒 As Integer = 60) As String
-        Dim 実行 = CType(メンバー(フォーム, "act実行する"), アクションクラス)
+        Dim 実行 = 非公開(Of アクションクラス)(フォーム, "act実行する")
         実行.実行する()
         Assert.True(待つ(Function() 出力(フォーム) <> "" AndAlso 実行.Enabled, 秒), "the run did not end: " & 出力(フォーム))
         Return 出力(フォーム)
@@ -79,27 +45,6 @@ Friend NotInheritable Class 実行テスト補助
         実行.実行する(モード, ファイル, 文字コード, File.ReadAllText(ファイル, 文字コード.Encoding), False)
         Assert.True(終わり.WaitOne(60000), "the runner did not end")
         Return 内容.ToString()
-    End Function
-
-    ''' <summary>Runs an action that shows a message box, closes the box and returns its text.</summary>
-    Shared Function メッセージボックスの文(操作 As Action) As String
-        Dim 文 As String = Nothing
-        Using タイマー As New Timer()
-            タイマー.Interval = 100
-            AddHandler タイマー.Tick,
-                Sub()
-                    For Each f As Form In Application.OpenForms
-                        If f.GetType().Name = "MessageBoxForm" Then
-                            文 = CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f))
-                            f.Close()
-                            Exit For
-                        End If
-                    Next
-                End Sub
-            タイマー.Start()
-            操作()
-        End Using
-        Return 文
     End Function
 
 End Class
@@ -125,11 +70,11 @@ Public Class 実行モードTests
     <Fact>
     Public Sub メニューで選んだモードで無題の文書を保存して実行する()
         Dim フォルダー = 実行テスト補助.用意する()
-        Dim フォーム = 実行テスト補助.開く("")
+        Dim フォーム = 文書フォームを作る("")
         Try
-            CType(実行テスト補助.メンバー(フォーム, "txt編集"), 編集ボックス).Text = "print('untitled ran')"
-            Dim メニュー = CType(実行テスト補助.メンバー(フォーム, "mnu実行モード"), 実行モード選択メニュー)
-            Dim ボタン = CType(実行テスト補助.メンバー(フォーム, "btn実行モード"), 実行モード選択実行ボタン)
+            編集欄(フォーム).Text = "print('untitled ran')"
+            Dim メニュー = 非公開(Of 実行モード選択メニュー)(フォーム, "mnu実行モード")
+            Dim ボタン = 非公開(Of 実行モード選択実行ボタン)(フォーム, "btn実行モード")
             Assert.Same(実行モードクラス.Browser, ボタン.選択された実行モード)
             メニュー.DropDownItems.OfType(Of 実行モードアイテム)().First(Function(i) i.実行モード Is 実行モードクラス.Python).PerformClick()
             Assert.Same(実行モードクラス.Python, ボタン.選択された実行モード)
@@ -157,16 +102,16 @@ Public Class スクリプト実行Tests
         Dim フォルダー = 実行テスト補助.用意する()
         Dim ファイル = Path.Combine(フォルダー, "hello.py")
         File.WriteAllText(ファイル, "import sys" & vbLf & "print('hello from python')" & vbLf & "print('to stderr', file=sys.stderr)" & vbLf)
-        Dim フォーム = 実行テスト補助.開く(ファイル)
+        Dim フォーム = 文書フォームを作る(ファイル)
         Try
-            Assert.Same(実行モードクラス.Python, CType(実行テスト補助.メンバー(フォーム, "btn実行モード"), 実行モード選択実行ボタン).選択された実行モード)
-            Dim 分割 = CType(実行テスト補助.メンバー(フォーム, "splエディター"), SplitContainer)
+            Assert.Same(実行モードクラス.Python, 非公開(Of 実行モード選択実行ボタン)(フォーム, "btn実行モード").選択された実行モード)
+            Dim 分割 = 非公開(Of SplitContainer)(フォーム, "splエディター")
             Assert.True(分割.Panel2Collapsed)
 
             Dim 出力 = 実行テスト補助.実行して待つ(フォーム)
             Assert.False(分割.Panel2Collapsed)
             Assert.Matches("(?s)-------- 出力 --------\r\nhello from python\r\n-------- エラー --------\r\nto stderr\r\n-------- 終了 --------", 出力)
-            Assert.True(実行テスト補助.待つ(Function() 分割.Panel2Collapsed, 10), "the pane did not hide after the run")
+            Assert.True(待つ(Function() 分割.Panel2Collapsed, 10), "the pane did not hide after the run")
         Finally
             フォーム.Dispose()
         End Try
@@ -194,11 +139,11 @@ Public Class コンパイル実行Tests
         Dim フォルダー = 実行テスト補助.用意する()
         Dim ファイル = Path.Combine(フォルダー, "prog.cs")
         File.WriteAllText(ファイル, "class P { static void Main() { System.IO.File.WriteAllText(""ran.txt"", ""ok""); } }")
-        Dim フォーム = 実行テスト補助.開く(ファイル)
+        Dim フォーム = 文書フォームを作る(ファイル)
         Try
             Dim 出力 = 実行テスト補助.実行して待つ(フォーム)
             Assert.Contains("""" & ファイル & """ のコンパイルに成功しました。", 出力)
-            Assert.True(実行テスト補助.待つ(Function() File.Exists(Path.Combine(フォルダー, "ran.txt")), 20), "the built program did not run: " & 出力)
+            Assert.True(待つ(Function() File.Exists(Path.Combine(フォルダー, "ran.txt")), 20), "the built program did not run: " & 出力)
         Finally
             フォーム.Dispose()
         End Try
@@ -214,7 +159,7 @@ Public Class LaTeX実行Tests
         Dim フォルダー = 実行テスト補助.用意する()
         Dim ファイル = Path.Combine(フォルダー, "doc.tex")
         File.WriteAllText(ファイル, "\documentclass{jarticle}" & vbLf & "\begin{document}" & vbLf & "日本語の文書。" & vbLf & "\end{document}" & vbLf)
-        Dim フォーム = 実行テスト補助.開く(ファイル)
+        Dim フォーム = 文書フォームを作る(ファイル)
         Try
             Dim 出力 = 実行テスト補助.実行して待つ(フォーム, 120)
             Assert.Contains("PDFを作成しました。", 出力)
@@ -265,7 +210,7 @@ Public Class 起動実行Tests
         Dim フォルダー = 実行テスト補助.用意する()
         Dim ファイル = Path.Combine(フォルダー, "run.bat")
         File.WriteAllText(ファイル, "sleep 1; echo batch > ran.txt" & vbLf)
-        Dim フォーム = 実行テスト補助.開く(ファイル)
+        Dim フォーム = 文書フォームを作る(ファイル)
         Try
             Dim 出力 = 実行テスト補助.実行して待つ(フォーム)
             Assert.Contains("命令 : /bin/sh", 出力)
@@ -288,11 +233,11 @@ Public Class AdobeReaderTests
         Dim ファイル = Path.Combine(フォルダー, "doc.tex")
         File.WriteAllText(ファイル, "x")
         File.WriteAllText(Path.ChangeExtension(ファイル, ".pdf"), "%PDF-1.4")
-        Return 実行テスト補助.開く(ファイル)
+        Return 文書フォームを作る(ファイル)
     End Function
 
     Private Shared Sub F8(フォーム As 文書フォーム)
-        CType(実行テスト補助.メンバー(フォーム, "actAdobeReaderで開く"), アクションクラス).実行する()
+        非公開(Of アクションクラス)(フォーム, "actAdobeReaderで開く").実行する()
     End Sub
 
     <Fact>
@@ -300,7 +245,7 @@ Public Class AdobeReaderTests
         Registry.LocalMachine.DeleteSubKeyTree(キー, False)
         Dim フォーム = PDFのある文書を開く()
         Try
-            Assert.Equal("Adobe Acrobat または Adobe Reader がインストールされていません。", 実行テスト補助.メッセージボックスの文(Sub() F8(フォーム)))
+            Assert.Equal("Adobe Acrobat または Adobe Reader がインストールされていません。", メッセージボックスの文(Sub() F8(フォーム)))
         Finally
             フォーム.Dispose()
         End Try
@@ -309,7 +254,7 @@ Public Class AdobeReaderTests
     ''' <summary>The registry entry points at the viewer stand-in, which logs what it was given.</summary>
     <Fact>
     Public Sub 登録されたビューアーにPDFを渡す()
-        Dim ビューアー = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "hosts", "bin", "Debug", "net48", "AcroRd32.exe"))
+        Dim ビューアー = stubsのパス("hosts", "bin", "Debug", "net48", "AcroRd32.exe")
         Dim ログ = Path.GetTempFileName()
         File.Delete(ログ)
         Environment.SetEnvironmentVariable("HOST_STANDIN_LOG", ログ)
@@ -318,8 +263,8 @@ Public Class AdobeReaderTests
         End Using
         Dim フォーム = PDFのある文書を開く()
         Try
-            Assert.Null(実行テスト補助.メッセージボックスの文(Sub() F8(フォーム)))
-            Assert.True(実行テスト補助.待つ(Function() File.Exists(ログ) AndAlso File.ReadAllText(ログ) <> "", 20), "the viewer was not started")
+            Assert.Null(メッセージボックスの文(Sub() F8(フォーム)))
+            Assert.True(待つ(Function() File.Exists(ログ) AndAlso File.ReadAllText(ログ) <> "", 20), "the viewer was not started")
             Assert.Equal("AcroRd32.exe " & Path.ChangeExtension(フォーム.現在のファイルのフルパス名, ".pdf"), File.ReadAllText(ログ).Trim())
         Finally
             フォーム.Dispose()

@@ -43,42 +43,9 @@ Public Class 文書フォームTests
 
     Private Shared ReadOnly SJIS As Text.Encoding = Text.Encoding.GetEncoding(932)
 
-    Private Shared Function 部品(Of T)(f As 文書フォーム, 名前 As String) As T
-        Dim 型 = GetType(文書フォーム)
-        Dim 旗 = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-        ' WithEvents fields are stored as "_name" behind a property.
-        Dim fi = If(型.GetField("_" & 名前, 旗), 型.GetField(名前, 旗))
-        Return CType(fi.GetValue(f), T)
-    End Function
-
     Private Shared Sub 実行(f As 文書フォーム, 名前 As String)
-        部品(Of アクションクラス)(f, 名前).実行する()
+        実行する(f, 名前)
         Application.DoEvents()
-    End Sub
-
-    ''' <summary>Mono's DoEvents raises no Application.Idle: the form's idle handler is run as Idle runs it.</summary>
-    Private Shared Sub アイドルにする(f As 文書フォーム)
-        Application.DoEvents()
-        GetType(CustomForm).GetMethod("アイドル状態になったイベントを発生させる", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {EventArgs.Empty})
-    End Sub
-
-    Private Shared Function 編集(f As 文書フォーム) As 編集ボックス
-        Return 部品(Of 編集ボックス)(f, "txt編集")
-    End Function
-
-    ''' <summary>Answers the next modal box (a question or a dialog) with 答え once it is shown.</summary>
-    Friend Shared Sub 次の問いに答える(答え As DialogResult)
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub(s, e)
-                               For Each 窓 As Form In Application.OpenForms
-                                   If 窓.Modal Then
-                                       t.Stop()
-                                       窓.DialogResult = 答え
-                                       Exit For
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
     End Sub
 
     Friend Shared Function 一時ファイル(拡張子 As String, 内容 As Byte()) As String
@@ -87,26 +54,10 @@ Public Class 文書フォームTests
         Return パス
     End Function
 
-    Friend Shared Function 開く(パス As String) As 文書フォーム
-        設定クラス.ロードする()
-        ' The image folder sits beside the program, not the test host: menus go without images.
-        Dim 辞書 = GetType(画像クラス).GetField("画像の辞書", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
-        If 辞書.GetValue(Nothing) Is Nothing Then
-            Dim 空 As New Dictionary(Of 画像クラス.サイズ型, Dictionary(Of String, Image))
-            For Each サイズ As 画像クラス.サイズ型 In [Enum].GetValues(GetType(画像クラス.サイズ型))
-                空.Add(サイズ, New Dictionary(Of String, Image))
-            Next
-            辞書.SetValue(Nothing, 空)
-        End If
-        文書フォーム管理クラス.文書フォームを開く(パス)
-        Application.DoEvents()
-        Return 文書フォーム管理クラス.文書フォームを検索する(パス)
-    End Function
-
     Friend Shared Sub 閉じる(ParamArray 窓() As 文書フォーム)
         For Each f In 窓
             If f.IsDisposed Then Continue For
-            If 編集(f).改変されたか Then 次の問いに答える(DialogResult.No)
+            If 編集欄(f).改変されたか Then 次の問いに答える(DialogResult.No)
             f.Close()
             Application.DoEvents()
         Next
@@ -115,23 +66,23 @@ Public Class 文書フォームTests
     <Fact>
     Public Sub 起動時のファイルと無題の文書を表示する()
         Dim パス = 一時ファイル(".txt", SJIS.GetBytes("日本語の文章" & vbCrLf & "2行目" & vbCrLf))
-        Dim f = 開く(パス)
-        Dim 無題 = 開く("")
+        Dim f = 管理クラスで開く(パス)
+        Dim 無題 = 管理クラスで開く("")
         Try
-            Assert.Equal("日本語の文章" & vbCrLf & "2行目" & vbCrLf, 編集(f).Text)
+            Assert.Equal("日本語の文章" & vbCrLf & "2行目" & vbCrLf, 編集欄(f).Text)
             Assert.StartsWith(IO.Path.GetFileName(パス) & " - ", f.Text)
-            Assert.Equal("全9字    1字目    [日] 65E5", 部品(Of テキスト情報ラベル)(f, "lblテキスト情報").Text)
-            編集(f).Document.SetSelection(6, 6)
-            Assert.EndsWith("[CRLF] 000D+000A", 部品(Of テキスト情報ラベル)(f, "lblテキスト情報").Text)
-            Assert.Equal("日本語 (シフトJIS)", 部品(Of 文字コード選択ボタン)(f, "btn文字コード").Text)
-            Assert.Equal("CR+LF", 部品(Of 改行コード選択ボタン)(f, "btn改行コード").Text)
-            編集(f).Document.Replace("追加")
+            Assert.Equal("全9字    1字目    [日] 65E5", 非公開(Of テキスト情報ラベル)(f, "lblテキスト情報").Text)
+            編集欄(f).Document.SetSelection(6, 6)
+            Assert.EndsWith("[CRLF] 000D+000A", 非公開(Of テキスト情報ラベル)(f, "lblテキスト情報").Text)
+            Assert.Equal("日本語 (シフトJIS)", 非公開(Of 文字コード選択ボタン)(f, "btn文字コード").Text)
+            Assert.Equal("CR+LF", 非公開(Of 改行コード選択ボタン)(f, "btn改行コード").Text)
+            編集欄(f).Document.Replace("追加")
             Assert.StartsWith(IO.Path.GetFileName(パス) & " * - ", f.Text)
 
             Assert.NotSame(f, 無題)
-            Assert.Equal("", 編集(無題).Text)
+            Assert.Equal("", 編集欄(無題).Text)
             Assert.DoesNotContain(" - ", 無題.Text)
-            Assert.StartsWith("全0字", 部品(Of テキスト情報ラベル)(無題, "lblテキスト情報").Text)
+            Assert.StartsWith("全0字", 非公開(Of テキスト情報ラベル)(無題, "lblテキスト情報").Text)
         Finally
             閉じる(f, 無題)
         End Try
@@ -140,13 +91,13 @@ Public Class 文書フォームTests
     <Fact>
     Public Sub 編集して保存すると元の文字コードと改行コードで書き戻す()
         Dim パス = 一時ファイル(".txt", Text.Encoding.GetEncoding(51932).GetBytes("一行目" & vbLf & "二行目"))
-        Dim f = 開く(パス)
+        Dim f = 管理クラスで開く(パス)
         Try
-            Dim 箱 = 編集(f)
+            Dim 箱 = 編集欄(f)
             箱.Document.SetSelection(箱.TextLength, 箱.TextLength)
             ' Enter, as the key reaches the editor.
             Dim 鍵 As New Message
-            箱.GetType().GetMethod("ProcessCmdKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(箱, New Object() {鍵, Keys.Enter})
+            非公開を呼ぶ(箱, "ProcessCmdKey", 鍵, Keys.Enter)
             箱.Document.Replace("三行目")
             実行(f, "act保存")
             Assert.Equal(Text.Encoding.GetEncoding(51932).GetBytes("一行目" & vbLf & "二行目" & vbLf & "三行目"), IO.File.ReadAllBytes(パス))
@@ -160,14 +111,14 @@ Public Class 文書フォームTests
     <Fact>
     Public Sub 開いているファイルを開くと新しい窓を作らない()
         Dim パス = 一時ファイル(".txt", SJIS.GetBytes("本文"))
-        Dim f = 開く(パス)
-        Dim 無題 = 開く("")
+        Dim f = 管理クラスで開く(パス)
+        Dim 無題 = 管理クラスで開く("")
         Try
             Dim 窓の数 = Application.OpenForms.Count
-            Assert.Same(f, 開く(パス))
+            Assert.Same(f, 管理クラスで開く(パス))
             ' Dropped on another window, the file stays in the window that has it.
             Dim データ As New DataObject(DataFormats.FileDrop, New String() {パス})
-            無題.GetType().GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(無題, New Object() {New DragEventArgs(データ, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
+            非公開を呼ぶ(無題, "OnDragDrop", New DragEventArgs(データ, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
             Assert.Equal("", 無題.現在のファイルのフルパス名)
             Assert.Equal(窓の数, Application.OpenForms.Count)
         Finally
@@ -178,17 +129,15 @@ Public Class 文書フォームTests
     <Fact>
     Public Sub ファイルを窓にドロップして開く()
         Dim パス = 一時ファイル(".txt", SJIS.GetBytes("落とした"))
-        Dim f = 開く("")
+        Dim f = 管理クラスで開く("")
         Try
             Dim データ As New DataObject(DataFormats.FileDrop, New String() {IO.Path.GetTempPath(), パス})
-            Dim 型 = GetType(Form)
-            Dim 旗 = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
             Dim 入る As New DragEventArgs(データ, 0, 0, 0, DragDropEffects.All, DragDropEffects.None)
-            型.GetMethod("OnDragEnter", 旗).Invoke(f, New Object() {入る})
+            非公開を呼ぶ(f, "OnDragEnter", 入る)
             Assert.Equal(DragDropEffects.Copy, 入る.Effect)
-            型.GetMethod("OnDragDrop", 旗).Invoke(f, New Object() {New DragEventArgs(データ, 0, 0, 0, DragDropEffects.All, DragDropEffects.Copy)})
+            非公開を呼ぶ(f, "OnDragDrop", New DragEventArgs(データ, 0, 0, 0, DragDropEffects.All, DragDropEffects.Copy))
             Assert.Equal(パス, f.現在のファイルのフルパス名)
-            Assert.Equal("落とした", 編集(f).Text)
+            Assert.Equal("落とした", 編集欄(f).Text)
         Finally
             閉じる(f)
         End Try
@@ -197,16 +146,16 @@ Public Class 文書フォームTests
     <Fact>
     Public Sub 別の文字コードで読み直しステータスバーで文字コードを変えて保存する()
         Dim パス = 一時ファイル(".txt", Text.Encoding.GetEncoding(51932).GetBytes("漢字の文章です"))
-        Dim f = 開く(パス)
+        Dim f = 管理クラスで開く(パス)
         Try
             Dim 項目 = Function(集まり As ToolStripItemCollection, 文字コード As 文字コードクラス) 集まり.OfType(Of 文字コードアイテム)().First(Function(i) i.文字コード Is 文字コード)
-            項目(部品(Of 読み直し選択メニュー)(f, "mnu読み直す").DropDownItems, 文字コードクラス.ShiftJIS).PerformClick()
-            Assert.NotEqual("漢字の文章です", 編集(f).Text)
-            Assert.Equal("日本語 (シフトJIS)", 部品(Of 文字コード選択ボタン)(f, "btn文字コード").Text)
-            項目(部品(Of 読み直し選択メニュー)(f, "mnu読み直す").DropDownItems, 文字コードクラス.EUC).PerformClick()
-            Assert.Equal("漢字の文章です", 編集(f).Text)
+            項目(非公開(Of 読み直し選択メニュー)(f, "mnu読み直す").DropDownItems, 文字コードクラス.ShiftJIS).PerformClick()
+            Assert.NotEqual("漢字の文章です", 編集欄(f).Text)
+            Assert.Equal("日本語 (シフトJIS)", 非公開(Of 文字コード選択ボタン)(f, "btn文字コード").Text)
+            項目(非公開(Of 読み直し選択メニュー)(f, "mnu読み直す").DropDownItems, 文字コードクラス.EUC).PerformClick()
+            Assert.Equal("漢字の文章です", 編集欄(f).Text)
 
-            項目(部品(Of 文字コード選択ボタン)(f, "btn文字コード").DropDownItems, 文字コードクラス.UTF8BOM).PerformClick()
+            項目(非公開(Of 文字コード選択ボタン)(f, "btn文字コード").DropDownItems, 文字コードクラス.UTF8BOM).PerformClick()
             Assert.Contains(" * - ", f.Text)
             実行(f, "act保存")
             Assert.Equal(New Byte() {&HEF, &HBB, &HBF}.Concat(Text.Encoding.UTF8.GetBytes("漢字の文章です")), IO.File.ReadAllBytes(パス))
@@ -218,12 +167,12 @@ Public Class 文書フォームTests
     <Fact>
     Public Sub 改行コードを選んで統一する()
         Dim パス = 一時ファイル(".txt", SJIS.GetBytes("a" & vbCrLf & "b" & vbCr & "c" & vbLf & "d"))
-        Dim f = 開く(パス)
+        Dim f = 管理クラスで開く(パス)
         Try
-            部品(Of 改行コード選択ボタン)(f, "btn改行コード").DropDownItems.OfType(Of 改行コードアイテム)().First(Function(i) i.改行コード Is 改行コードクラス.LF).PerformClick()
+            非公開(Of 改行コード選択ボタン)(f, "btn改行コード").DropDownItems.OfType(Of 改行コードアイテム)().First(Function(i) i.改行コード Is 改行コードクラス.LF).PerformClick()
             次の問いに答える(DialogResult.Cancel)
             実行(f, "act改行コードを統一する")
-            Assert.Equal("a" & vbCrLf & "b" & vbCr & "c" & vbLf & "d", 編集(f).Text)
+            Assert.Equal("a" & vbCrLf & "b" & vbCr & "c" & vbLf & "d", 編集欄(f).Text)
             次の問いに答える(DialogResult.OK)
             実行(f, "act改行コードを統一する")
             実行(f, "act保存")
@@ -235,20 +184,20 @@ Public Class 文書フォームTests
 
     <Fact>
     Public Sub 編集メニューの操作()
-        Dim f = 開く("")
+        Dim f = 管理クラスで開く("")
         Try
             f.Show()
-            Dim 箱 = 編集(f)
+            Dim 箱 = 編集欄(f)
             箱.Focus()
             箱.Document.Replace("abc")
             アイドルにする(f)
-            Assert.True(部品(Of アクションクラス)(f, "act元に戻す").Enabled)
-            Assert.False(部品(Of アクションクラス)(f, "actコピー").Enabled)
+            Assert.True(非公開(Of アクションクラス)(f, "act元に戻す").Enabled)
+            Assert.False(非公開(Of アクションクラス)(f, "actコピー").Enabled)
             ' Select All from the context menu, as the user reaches it.
-            部品(Of コンテキストメニュー)(f, "stp編集ボックス").Items.OfType(Of ToolStripMenuItem)().First(Function(i) i.Text.StartsWith("すべて選択")).PerformClick()
+            非公開(Of コンテキストメニュー)(f, "stp編集ボックス").Items.OfType(Of ToolStripMenuItem)().First(Function(i) i.Text.StartsWith("すべて選択")).PerformClick()
             Assert.Equal(3, 箱.GetSelectedTextLength)
             アイドルにする(f)
-            Assert.True(部品(Of アクションクラス)(f, "actコピー").Enabled)
+            Assert.True(非公開(Of アクションクラス)(f, "actコピー").Enabled)
             実行(f, "actコピー")
             Assert.Equal("abc", Clipboard.GetText())
             実行(f, "act削除")
@@ -273,10 +222,10 @@ Public Class 文書フォームTests
 
     <Fact>
     Public Sub 表示メニューの切り替えと拡大縮小()
-        Dim f = 開く("")
+        Dim f = 管理クラスで開く("")
         Try
             f.Show()
-            Dim 箱 = 編集(f)
+            Dim 箱 = 編集欄(f)
             Dim 既定 = 設定クラス.データ
             実行(f, "act右端で折り返す")
             Assert.Equal(Not 設定クラス.既定のデータ.右端で折り返すか, 箱.WordWrap)
@@ -285,17 +234,17 @@ Public Class 文書フォームTests
             実行(f, "actルーラー")
             Assert.Equal(Not 設定クラス.既定のデータ.ルーラーを表示するか, 箱.ShowsHRuler)
             実行(f, "actツールバー")
-            Assert.Equal(Not 設定クラス.既定のデータ.ツールバーを表示するか, 部品(Of ツールバー)(f, "stpツール").Visible)
-            Assert.Equal(設定クラス.データ.ツールバーを表示するか, 部品(Of アクションクラス)(f, "actツールバー").Checked)
+            Assert.Equal(Not 設定クラス.既定のデータ.ツールバーを表示するか, 非公開(Of ツールバー)(f, "stpツール").Visible)
+            Assert.Equal(設定クラス.データ.ツールバーを表示するか, 非公開(Of アクションクラス)(f, "actツールバー").Checked)
             実行(f, "actメッセージを常に表示する")
-            Assert.Equal(Not 設定クラス.データ.メッセージを常に表示するか, 部品(Of CustomSplitContainer)(f, "splエディター").Panel2Collapsed)
+            Assert.Equal(Not 設定クラス.データ.メッセージを常に表示するか, 非公開(Of CustomSplitContainer)(f, "splエディター").Panel2Collapsed)
             Dim 大きさ = 箱.FontInfo.Size
             実行(f, "act拡大する")
-            Assert.Equal((大きさ + 1) & "pt", 部品(Of ツールラベル)(f, "lblフォントサイズ").Text)
+            Assert.Equal((大きさ + 1) & "pt", 非公開(Of ツールラベル)(f, "lblフォントサイズ").Text)
             実行(f, "act縮小する")
             実行(f, "act縮小する")
             Assert.Equal(大きさ - 1, 箱.Font.SizeInPoints, 1)
-            Assert.Equal((大きさ - 1) & "pt", 部品(Of ツールラベル)(f, "lblフォントサイズ").Text)
+            Assert.Equal((大きさ - 1) & "pt", 非公開(Of ツールラベル)(f, "lblフォントサイズ").Text)
         Finally
             閉じる(f)
             設定クラス.ロードする()
@@ -304,10 +253,10 @@ Public Class 文書フォームTests
 
     <Fact>
     Public Sub 変更した文書を閉じるときに保存を問う()
-        Dim f = 開く("")
+        Dim f = 管理クラスで開く("")
         Try
             f.Show()
-            編集(f).Document.Replace("未保存")
+            編集欄(f).Document.Replace("未保存")
             次の問いに答える(DialogResult.Cancel)
             f.Close()
             Application.DoEvents()
@@ -337,7 +286,7 @@ Public Class 文書フォームTests
     <Fact>
     Public Sub 二つ目の起動からWM_COPYDATAで渡されたファイルを開く()
         Dim パス = 一時ファイル(".txt", SJIS.GetBytes("渡された"))
-        Dim f = 開く("")
+        Dim f = 管理クラスで開く("")
         Dim 構造 = Runtime.InteropServices.Marshal.AllocHGlobal(IntPtr.Size * 3)
         Dim 文字列 = Runtime.InteropServices.Marshal.StringToHGlobalUni(パス)
         Try
@@ -346,11 +295,11 @@ Public Class 文書フォームTests
             Runtime.InteropServices.Marshal.WriteInt32(構造, IntPtr.Size, (パス.Length + 1) * 2)
             Runtime.InteropServices.Marshal.WriteIntPtr(構造, IntPtr.Size * 2, 文字列)
             Dim 通知 = Message.Create(f.Handle, &H4A, IntPtr.Zero, 構造)
-            GetType(文書フォーム).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {通知})
+            非公開を呼ぶ(f, "WndProc", 通知)
             Dim 新しい窓 = 文書フォーム管理クラス.文書フォームを検索する(パス)
             Assert.NotNull(新しい窓)
             Assert.NotSame(f, 新しい窓)
-            Assert.Equal("渡された", 編集(新しい窓).Text)
+            Assert.Equal("渡された", 編集欄(新しい窓).Text)
             閉じる(新しい窓)
         Finally
             Runtime.InteropServices.Marshal.FreeHGlobal(文字列)
@@ -365,18 +314,15 @@ Public Class 文書フォームTests
         Dim ログ = IO.Path.GetTempFileName()
         Dim 元のPATH = Environment.GetEnvironmentVariable("PATH")
         ' The stand-in for explorer.exe, as the README's start command puts it on the PATH.
-        Dim 代役 = IO.Path.GetFullPath(IO.Path.Combine(IO.Path.GetDirectoryName(New Uri(GetType(文書フォームTests).Assembly.CodeBase).LocalPath), "..", "..", "..", "..", "stubs", "hosts", "bin", "Debug", "net48"))
+        Dim 代役 = stubsのパス("hosts", "bin", "Debug", "net48")
         Environment.SetEnvironmentVariable("PATH", 代役 & IO.Path.PathSeparator & 元のPATH)
         Environment.SetEnvironmentVariable("HOST_STANDIN_LOG", ログ)
-        Dim f = 開く(パス)
+        Dim f = 管理クラスで開く(パス)
         Try
             アイドルにする(f)
-            Assert.True(部品(Of アクションクラス)(f, "actファイルの場所を開く").Enabled)
+            Assert.True(非公開(Of アクションクラス)(f, "actファイルの場所を開く").Enabled)
             実行(f, "actファイルの場所を開く")
-            Dim 期限 = Now.AddSeconds(20)
-            Do While IO.File.ReadAllText(ログ) = "" AndAlso Now < 期限
-                Threading.Thread.Sleep(100)
-            Loop
+            待つ(Function() IO.File.ReadAllText(ログ) <> "", 20)
             Assert.Equal("explorer.exe /select," & パス & vbLf, IO.File.ReadAllText(ログ))
         Finally
             Environment.SetEnvironmentVariable("PATH", 元のPATH)

@@ -1,56 +1,19 @@
-Imports System.Reflection
 Imports TextEditor.文書
 
-''' <summary>A 文書フォーム as the program builds it, with its text, selection and private parts.</summary>
+''' <summary>A 文書フォーム as the program builds it, with its text and selection.</summary>
 Friend Module 検索テスト補助
-
-    Function 非公開(ByVal 対象 As Object, ByVal 名前 As String) As Object
-        Dim 型 As Type = 対象.GetType()
-        Dim 範囲 = BindingFlags.NonPublic Or BindingFlags.Instance
-        Do Until 型 Is Nothing
-            Dim f = 型.GetField(名前, 範囲)
-            If f IsNot Nothing Then Return f.GetValue(対象)
-            Dim p = 型.GetProperty(名前, 範囲)
-            If p IsNot Nothing Then Return p.GetValue(対象)
-            型 = 型.BaseType
-        Loop
-        Throw New MissingMemberException(名前)
-    End Function
-
-    ''' <summary>Runs one of the form's actions (its menu command) by its field name.</summary>
-    Sub 実行する(ByVal フォーム As 文書フォーム, ByVal アクション名 As String)
-        CType(非公開(フォーム, アクション名), アクションクラス).実行する()
-    End Sub
-
-    Sub 押す(ByVal ダイアログ As Form, ByVal ボタン名 As String)
-        CType(非公開(ダイアログ, ボタン名), Button).PerformClick()
-    End Sub
 
     ''' <summary>A 文書フォーム built as 文書フォーム管理クラス builds it, holding 本文 with 開始..終了 selected.</summary>
     Function 文書を開く(ByVal 本文 As String, ByVal 開始 As Integer, ByVal 終了 As Integer) As 文書フォーム
-        ' Main reads the images beside the executable, which here is the test host: the forms get
-        ' empty image tables instead.
-        Dim 画像の辞書 = GetType(画像クラス).GetField("画像の辞書", BindingFlags.NonPublic Or BindingFlags.Static)
-        If 画像の辞書.GetValue(Nothing) Is Nothing Then
-            画像の辞書.SetValue(Nothing, [Enum].GetValues(GetType(画像クラス.サイズ型)).Cast(Of 画像クラス.サイズ型).
-                                  ToDictionary(Function(サイズ) サイズ, Function(サイズ) New Dictionary(Of String, Image)))
-        End If
-        Dim フォーム As New 文書フォーム
-        フォーム.初期化する()
-        フォーム.表示する("")
-        Dim 編集 = 編集ボックス(フォーム)
-        編集.Document.Text = 本文
-        編集.Document.SetSelection(開始, 終了)
+        Dim フォーム = 文書フォームを作る("")
+        編集欄(フォーム).Document.Text = 本文
+        編集欄(フォーム).Document.SetSelection(開始, 終了)
         Return フォーム
-    End Function
-
-    Function 編集ボックス(ByVal フォーム As 文書フォーム) As 編集ボックス
-        Return CType(非公開(フォーム, "txt編集"), 編集ボックス)
     End Function
 
     Function 選択範囲(ByVal フォーム As 文書フォーム) As String
         Dim 開始, 終了 As Integer
-        編集ボックス(フォーム).Document.GetSelection(開始, 終了)
+        編集欄(フォーム).Document.GetSelection(開始, 終了)
         Return 開始 & "-" & 終了
     End Function
 
@@ -67,7 +30,7 @@ Public Class 検索ダイアログTests
         Using フォーム = 文書を開く("abc ABC abc", 0, 3)
             実行する(フォーム, "act検索")
             Dim ダイアログ = CType(非公開(フォーム, "dlg検索"), Form)
-            Dim 文書 = 編集ボックス(フォーム).Document
+            Dim 文書 = 編集欄(フォーム).Document
             Assert.Equal("abc", 非公開(ダイアログ, "txt検索文字列").Text)
             Assert.True(文書.IsMarked(4, 0))
             押す(ダイアログ, "btn次を検索")
@@ -99,7 +62,7 @@ Public Class 検索ダイアログTests
             押す(ダイアログ, "btn次を検索")
             Assert.Equal("8-11", 選択範囲(フォーム))
             非公開(ダイアログ, "chk大文字と小文字を区別する").Checked = False
-            編集ボックス(フォーム).Document.SetSelection(3, 3)
+            編集欄(フォーム).Document.SetSelection(3, 3)
             押す(ダイアログ, "btn前を検索")
             Assert.Equal("0-3", 選択範囲(フォーム))
             非公開(ダイアログ, "txt検索文字列").Text = "a("
@@ -122,7 +85,7 @@ Public Class 置換ダイアログTests
         Using フォーム = 文書を開く("cat hat cat cat", 0, 0)
             実行する(フォーム, "act置換")
             Dim ダイアログ = CType(非公開(フォーム, "dlg置換"), Form)
-            Dim 文書 = 編集ボックス(フォーム).Document
+            Dim 文書 = 編集欄(フォーム).Document
             押す(ダイアログ, "btn次を検索")
             Assert.Equal("0-3", 選択範囲(フォーム))
             押す(ダイアログ, "btn置換して次に")
@@ -145,7 +108,7 @@ Public Class 置換ダイアログTests
             Assert.True(非公開(ダイアログ, "chk選択した範囲のみ").Checked)
             Assert.False(非公開(ダイアログ, "btn次を検索").Enabled)
             押す(ダイアログ, "btnすべて置換")
-            Assert.Equal("1a" & vbCrLf & "2b" & vbCrLf & "c3", 編集ボックス(フォーム).Document.Text)
+            Assert.Equal("1a" & vbCrLf & "2b" & vbCrLf & "c3", 編集欄(フォーム).Document.Text)
         End Using
     End Sub
 
@@ -159,7 +122,7 @@ Public Class 置換ダイアログTests
         Using フォーム = 文書を開く("A.b a.b Axb A.b", 0, 0)
             実行する(フォーム, "act置換")
             押す(CType(非公開(フォーム, "dlg置換"), Form), "btnすべて置換")
-            Assert.Equal("X a.b Axb X", 編集ボックス(フォーム).Document.Text)
+            Assert.Equal("X a.b Axb X", 編集欄(フォーム).Document.Text)
         End Using
     End Sub
 
@@ -173,7 +136,7 @@ Public Class 定型置換とWeb検索Tests
         設定クラス.ロードする()
         Using フォーム = 文書を開く("x abc y", 2, 5)
             実行する(フォーム, "act定型置換する")
-            Assert.Equal("x \bd{abc} y", 編集ボックス(フォーム).Document.Text)
+            Assert.Equal("x \bd{abc} y", 編集欄(フォーム).Document.Text)
             Assert.Equal("2-10", 選択範囲(フォーム))
         End Using
     End Sub
@@ -183,21 +146,10 @@ Public Class 定型置換とWeb検索Tests
         設定クラス.ロードする()
         設定クラス.データ.定型検索パターン = "(abc"
         Dim 見出し As String = Nothing
-        Using フォーム = 文書を開く("x abc y", 2, 5), タイマー As New Timer With {.Interval = 200}
-            ' The error box is modal: a timer in its message loop reads its caption and closes it.
-            AddHandler タイマー.Tick, Sub()
-                                        For Each 開いた As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                            If 開いた.GetType().Name = "MessageBoxForm" Then
-                                                見出し = 開いた.Text
-                                                開いた.Close()
-                                            End If
-                                        Next
-                                    End Sub
-            タイマー.Start()
-            実行する(フォーム, "act定型置換する")
-            タイマー.Stop()
+        Using フォーム = 文書を開く("x abc y", 2, 5)
+            メッセージボックスの文(Sub() 実行する(フォーム, "act定型置換する"), 見出し)
             Assert.Equal("エラー", 見出し)
-            Assert.Equal("x abc y", 編集ボックス(フォーム).Document.Text)
+            Assert.Equal("x abc y", 編集欄(フォーム).Document.Text)
         End Using
     End Sub
 
@@ -219,10 +171,7 @@ Public Class 定型置換とWeb検索Tests
             Using フォーム = 文書を開く("find abc now", 5, 8)
                 実行する(フォーム, "actWeb検索")
             End Using
-            Dim 期限 = DateTime.Now.AddSeconds(10)
-            Do Until IO.File.Exists(ログ) AndAlso IO.File.ReadAllText(ログ) <> "" OrElse 期限 < DateTime.Now
-                Threading.Thread.Sleep(100)
-            Loop
+            待つ(Function() IO.File.Exists(ログ) AndAlso IO.File.ReadAllText(ログ) <> "", 10)
             Assert.EndsWith("https://example.org/search?q=abc", IO.File.ReadAllText(ログ).Trim())
         Finally
             Environment.SetEnvironmentVariable("PATH", 元のPATH)

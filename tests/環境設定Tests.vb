@@ -10,20 +10,6 @@ Public Class 環境設定Tests
         Return CType(親.Controls.Find(名前, True)(0), T)
     End Function
 
-    Friend Shared Function 文書フォームを開く() As 文書フォーム
-        設定クラス.ロードする()
-        ' The image folder sits beside the program, not the test host: menus go without images.
-        Dim 辞書 = GetType(画像クラス).GetField("画像の辞書", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
-        If 辞書.GetValue(Nothing) Is Nothing Then
-            辞書.SetValue(Nothing, [Enum].GetValues(GetType(画像クラス.サイズ型)).Cast(Of 画像クラス.サイズ型).
-                              ToDictionary(Function(サイズ) サイズ, Function(サイズ) New Dictionary(Of String, Image)))
-        End If
-        Dim パス = IO.Path.GetTempFileName()
-        文書フォーム管理クラス.文書フォームを開く(パス)
-        Application.DoEvents()
-        Return 文書フォーム管理クラス.文書フォームを検索する(パス)
-    End Function
-
     ''' <summary>Clicks the menu item whose text starts with 項目名 and returns the screen it shows.</summary>
     Friend Shared Function メニューから開く(Of T As Form)(f As 文書フォーム, 項目名 As String) As T
         Dim 項目 = f.MainMenuStrip.Items.OfType(Of ToolStripMenuItem).
@@ -44,7 +30,7 @@ Public Class 環境設定Tests
 
     <Fact>
     Public Sub OKで設定を書き開いている文書フォームに適用する()
-        Dim f = 文書フォームを開く()
+        Dim f = 管理クラスで開く(IO.Path.GetTempFileName())
         Try
             Dim d = メニューから開く(Of 環境設定ダイアログ)(f, "環境設定")
             部品(Of CheckBox)(d, "chkツールバーを表示する").Checked = False
@@ -63,7 +49,7 @@ Public Class 環境設定Tests
 
     <Fact>
     Public Sub キャンセルは設定を変えない()
-        Dim f = 文書フォームを開く()
+        Dim f = 管理クラスで開く(IO.Path.GetTempFileName())
         Try
             Dim d = メニューから開く(Of 環境設定ダイアログ)(f, "環境設定")
             部品(Of CheckBox)(d, "chkツールバーを表示する").Checked = False
@@ -79,7 +65,7 @@ Public Class 環境設定Tests
 
     <Fact>
     Public Sub コマンドを既定に戻してOKで書く()
-        Dim f = 文書フォームを開く()
+        Dim f = 管理クラスで開く(IO.Path.GetTempFileName())
         Try
             Dim コマンド = コマンドクラス.コマンドの列挙.First(Function(c) c.既定の命令 <> "")
             コマンド.命令 = "別の命令"
@@ -98,7 +84,7 @@ Public Class 環境設定Tests
 
     <Fact>
     Public Sub バージョン情報を表示して閉じる()
-        Dim f = 文書フォームを開く()
+        Dim f = 管理クラスで開く(IO.Path.GetTempFileName())
         Try
             Dim d = メニューから開く(Of バージョン情報ダイアログ)(f, "バージョン情報")
             Assert.True(d.Visible)
@@ -152,7 +138,7 @@ Public Class 関連付けTests
         Dim f As 文書フォーム = Nothing
         Try
             Assert.Null(既定値(タイプ))
-            f = 環境設定Tests.文書フォームを開く()
+            f = 管理クラスで開く(IO.Path.GetTempFileName())
             Dim d = 環境設定Tests.メニューから開く(Of 関連付けダイアログ)(f, "ファイルの関連付け")
             Dim 行 = 環境設定Tests.部品(Of Control)(d, "pnl拡張子").Controls.OfType(Of 拡張子コントロール).
                 First(Function(c) 環境設定Tests.部品(Of CheckBox)(c, "chk拡張子").Text = 拡張子)

@@ -1,25 +1,8 @@
-Imports System.Reflection
 Imports Sgry.Azuki
 Imports TextEditor.文書
 
 ''' <summary>Edit boxes and document forms as the program builds them, and the classes they hold.</summary>
 Friend Module 編集モードテスト補助
-
-    Function 非公開メンバー(ByVal 対象 As Object, ByVal 名前 As String) As Object
-        Dim 型 As Type = 対象.GetType()
-        Dim 範囲 = BindingFlags.NonPublic Or BindingFlags.Instance
-        Do Until 型 Is Nothing
-            Dim f = 型.GetField(名前, 範囲)
-            If f IsNot Nothing Then Return f.GetValue(対象)
-            ' WithEvents fields are properties.
-            Dim p = 型.GetProperty(名前, 範囲)
-            If p IsNot Nothing Then Return p.GetValue(対象)
-            Dim m = 型.GetMethod(名前, 範囲, Nothing, Type.EmptyTypes, Nothing)
-            If m IsNot Nothing Then Return m.Invoke(対象, Nothing)
-            型 = 型.BaseType
-        Loop
-        Throw New MissingMemberException(名前)
-    End Function
 
     ''' <summary>An edit box that has opened a file with this name and text.</summary>
     Function ファイルとして開く(ByVal ファイル名 As String, ByVal 本文 As String) As 編集ボックス
@@ -33,23 +16,11 @@ Friend Module 編集モードテスト補助
     End Function
 
     ''' <summary>A new document form, as 文書フォーム管理クラス builds it, with 本文 in plain mode.</summary>
-    Function 文書フォームを作る(ByVal 本文 As String) As 文書フォーム
+    Function 本文の文書フォームを作る(ByVal 本文 As String) As 文書フォーム
         設定クラス.ロードする()
-        ' Main reads the images beside the executable, which here is the test host.
-        Dim 辞書 = GetType(画像クラス).GetField("画像の辞書", BindingFlags.NonPublic Or BindingFlags.Static)
-        If 辞書.GetValue(Nothing) Is Nothing Then
-            辞書.SetValue(Nothing, [Enum].GetValues(GetType(画像クラス.サイズ型)).Cast(Of 画像クラス.サイズ型).
-                            ToDictionary(Function(サイズ) サイズ, Function(サイズ) New Dictionary(Of String, Image)))
-        End If
-        Dim フォーム As New 文書フォーム
-        フォーム.初期化する()
-        非公開メンバー(フォーム, "新規に開始する")
+        Dim フォーム = 文書フォームを作る("")
         編集欄(フォーム).Document.Text = 本文
         Return フォーム
-    End Function
-
-    Function 編集欄(ByVal フォーム As 文書フォーム) As 編集ボックス
-        Return CType(非公開メンバー(フォーム, "txt編集"), 編集ボックス)
     End Function
 
     ''' <summary>The classes of the characters of 部分 (its first occurrence from 位置), joined by ",".</summary>
@@ -135,15 +106,15 @@ Public Class 編集モードのコメントTests
     <Fact>
     Public Sub 選択した行をコメントにして解除すると元に戻る()
         Dim 本文 = "def f(x):" & vbLf & "    # square" & vbLf & "    return x" & vbLf
-        Dim フォーム = 文書フォームを作る(本文)
+        Dim フォーム = 本文の文書フォームを作る(本文)
         Dim 編集 = 編集欄(フォーム)
         編集.編集モード = 編集モードクラス.Python
         ' From inside line 1 to the head of line 3: line 3 is left out.
         編集.Document.SetSelection(4, 23)
-        CType(非公開メンバー(フォーム, "actコメントにする"), アクションクラス).実行する()
+        実行する(フォーム, "actコメントにする")
         Assert.Equal("#def f(x):" & vbLf & "#    # square" & vbLf & "    return x" & vbLf, 編集.Document.Text)
         Assert.Equal("#def f(x):" & vbLf & "#    # square", 編集.GetSelectedText())
-        CType(非公開メンバー(フォーム, "actコメントを解除する"), アクションクラス).実行する()
+        実行する(フォーム, "actコメントを解除する")
         Assert.Equal(本文, 編集.Document.Text)
     End Sub
 
@@ -160,16 +131,15 @@ Public Class 編集モードのコメントTests
 
     <Fact>
     Public Sub 記号のないモードではコメントの操作が使えない()
-        Dim フォーム = 文書フォームを作る("a")
+        Dim フォーム = 本文の文書フォームを作る("a")
         Dim 編集 = 編集欄(フォーム)
-        Dim アイドル = Sub() GetType(CustomForm).GetMethod("アイドル状態になったイベントを発生させる", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(フォーム, {EventArgs.Empty})
-        アイドル()
-        Assert.False(CType(非公開メンバー(フォーム, "actコメントにする"), アクションクラス).Enabled)
+        アイドルにする(フォーム)
+        Assert.False(非公開(Of アクションクラス)(フォーム, "actコメントにする").Enabled)
         編集.コメントにする()
         Assert.Equal("a", 編集.Document.Text)
         編集.編集モード = 編集モードクラス.tfm
-        アイドル()
-        Assert.True(CType(非公開メンバー(フォーム, "actコメントを解除する"), アクションクラス).Enabled)
+        アイドルにする(フォーム)
+        Assert.True(非公開(Of アクションクラス)(フォーム, "actコメントを解除する").Enabled)
     End Sub
 
 End Class
@@ -179,8 +149,8 @@ Public Class 編集モードの選択Tests
 
     <Fact>
     Public Sub 状態バーのボタンで選ぶとすぐに色分けし直される()
-        Dim フォーム = 文書フォームを作る("# c")
-        Dim ボタン = CType(非公開メンバー(フォーム, "btn編集モード"), 編集モード選択ボタン)
+        Dim フォーム = 本文の文書フォームを作る("# c")
+        Dim ボタン = 非公開(Of 編集モード選択ボタン)(フォーム, "btn編集モード")
         Assert.Equal("プレーン", ボタン.Text)
         ボタン.DropDownItems.Cast(Of 編集モードアイテム).Single(Function(項目) 項目.編集モード Is 編集モードクラス.Python).PerformClick()
         Assert.Same(編集モードクラス.Python, 編集欄(フォーム).編集モード)
@@ -214,7 +184,7 @@ Public Class 編集モードのオートインデントTests
     <Fact>
     Public Sub Enterで次の行をモードに合わせて字下げする()
         Dim 編集 = ファイルとして開く("字下げ.py", "  if x:")
-        Dim Enter = Sub() 編集.GetType().GetMethod("ProcessCmdKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(編集, {New Message(), Keys.Enter})
+        Dim Enter = Sub() 非公開を呼ぶ(編集, "ProcessCmdKey", New Message(), Keys.Enter)
         編集.Document.SetSelection(7, 7)
         Dim 改行 = 編集.Document.EolCode
         Enter()
