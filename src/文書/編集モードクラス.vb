@@ -20,19 +20,13 @@ Namespace 文書
         'コメントを検出する正規表現: 行コメントの始まり、ブロックコメントの始まりと終わり
         Public 先頭の検出, 開始の検出, 終了の検出 As String
 
-        Private ReadOnly ハイライターの控え As Sgry.Azuki.Highlighter.IHighlighter
+        Public ReadOnly ハイライター As Sgry.Azuki.Highlighter.IHighlighter
 
         Protected Sub New()
             ' The delegate dispatches to the subclass's 解析する, so one highlighter serves every
             ' document in this mode.
-            ハイライターの控え = New CustomHighlighter(AddressOf 解析する)
+            ハイライター = New CustomHighlighter(AddressOf 解析する)
         End Sub
-
-        Public ReadOnly Property ハイライター() As Sgry.Azuki.Highlighter.IHighlighter
-            Get
-                Return ハイライターの控え
-            End Get
-        End Property
 
         ''' <summary>
         ''' 文書全体を色分けします。終了位置は含みません。
