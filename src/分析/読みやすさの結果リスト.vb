@@ -103,7 +103,7 @@ Public Class 読みやすさの結果リスト
     ''' is a kanji in planes 2 and 3.
     ''' </summary>
     Private Shared Function 種類(ByVal 文字 As Char) As 文字の種類
-        Dim コード As Integer = AscW(文字) And &HFFFF
+        Dim コード As Integer = AscW(文字)
         If Char.IsWhiteSpace(文字) Then
             Return 文字の種類.空白
         ElseIf (コード >= &H3400 AndAlso コード <= &H4DBF) OrElse (コード >= &H4E00 AndAlso コード <= &H9FFF) OrElse
