@@ -19,7 +19,7 @@ Public Class 漢字データクラス
         Next
     End Sub
 
-    Default Public Property Item(ByVal 学年 As 学年クラス) As String
+    Default Public Property 漢字(ByVal 学年 As 学年クラス) As String
         Get
             Return 漢字の配列(学年.インデックス)
         End Get
