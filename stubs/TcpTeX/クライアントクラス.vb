@@ -3,7 +3,7 @@
 ' replacement with only the members LaTeX実行クラス calls. Its counterpart, a stand-in server, is
 ' stubs/TcpTeXServer.
 '
-' Wire protocol (the same comment heads stubs/TcpTeXServer/TcpTeXServer.vb):
+' Wire protocol (the server, stubs/TcpTeXServer/TcpTeXServer.vb, speaks the same):
 '   Every frame is one type byte (an ASCII letter), an Int32 payload length (little-endian, as
 '   BinaryWriter writes it) and the payload. Text is UTF-8.
 '   Client to server, in this order:

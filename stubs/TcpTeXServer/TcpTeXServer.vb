@@ -8,21 +8,7 @@
 '   request without one runs without shell escape. With no PASSWORD configured, shell escape is
 '   never granted and a shellpw sent by the client is ignored.
 '
-' Wire protocol (the same comment heads stubs/TcpTeX/クライアントクラス.vb):
-'   Every frame is one type byte (an ASCII letter), an Int32 payload length (little-endian, as
-'   BinaryWriter writes it) and the payload. Text is UTF-8.
-'   Client to server, in this order:
-'     "O"  the option string as the program built it ("engine=pLaTeX,kanji=utf8,repeat=2,...,").
-'     "T"  the TeX file.
-'     "U"  one frame per upload= entry of the options, each a file beside the TeX file.
-'     "E"  end of the request, empty payload.
-'     A file payload is an Int32 byte length of the name, the UTF-8 name (relative to the TeX
-'     file's folder) and then the file's bytes.
-'   Server to client, after the request:
-'     "M"  a message for the user (an output line or a remark of the server).
-'     "L"  the log file of the run, as text.
-'     "P"  the PDF file's bytes; absent when no PDF was made.
-'     "E"  end of the reply, empty payload; the server then closes the connection.
+' Wire protocol: described once, at the top of stubs/TcpTeX/クライアントクラス.vb.
 
 Imports System.IO
 Imports System.Net
