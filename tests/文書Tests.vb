@@ -89,6 +89,27 @@ Public Class 文書フォームTests
     End Sub
 
     <Fact>
+    Public Sub 開けないファイルでは無題の文書を表示し開いている文書は残す()
+        Dim 無いパス = IO.Path.Combine(IO.Path.GetTempPath(), "文書Tests-" & Guid.NewGuid().ToString("N") & ".txt")
+        Dim 文 = メッセージボックスの文(Sub() 管理クラスで開く(無いパス))
+        Dim f = 文書フォーム管理クラス.文書フォームを検索する("")
+        Try
+            Assert.Contains(IO.Path.GetFileName(無いパス), 文)
+            Assert.True(f.Visible)
+            Assert.Equal("", 編集欄(f).Text)
+            アイドルにする(f)
+            ' A failed open in a window that shows a document keeps that document.
+            編集欄(f).Document.Replace("入力")
+            Assert.ThrowsAny(Of IO.IOException)(Sub() 編集欄(f).ファイルを開く(無いパス))
+            Assert.Equal("入力", 編集欄(f).Text)
+            Assert.True(編集欄(f).改変されたか)
+            アイドルにする(f)
+        Finally
+            閉じる(f)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub 編集して保存すると元の文字コードと改行コードで書き戻す()
         Dim パス = 一時ファイル(".txt", Text.Encoding.GetEncoding(51932).GetBytes("一行目" & vbLf & "二行目"))
         Dim f = 管理クラスで開く(パス)

@@ -151,14 +151,15 @@ Public Class 文書フォーム
     End Sub
 
     Public Sub 表示する(ByVal ファイルのフルパス名 As String)
-        ' An empty path starts a new document. If the open fails, the error is shown and the form
-        ' keeps its previous contents.
+        ' An empty path starts a new document. If the open fails, the new form starts an empty
+        ' document and the error is shown.
         If String.IsNullOrEmpty(ファイルのフルパス名) Then
             新規に開始する()
         Else
             Try
                 Me.ファイルを開く(ファイルのフルパス名)
             Catch ex As Exception
+                新規に開始する()
                 MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End If

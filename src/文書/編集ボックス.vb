@@ -199,11 +199,14 @@ Partial Public Class 編集ボックス
     End Sub
 
     Public Sub ファイルを開く(ByVal ファイルのフルパス名 As String, ByVal 文字コード As 文字コードクラス)
-        現在のファイル = New ファイルクラス
+        ' The file is read before anything is replaced, so a failed open keeps the current document.
+        Dim 開いたファイル As New ファイルクラス
+        Dim 開いたテキスト As String = 開いたファイル.開く(ファイルのフルパス名, 文字コード)
+        現在のファイル = 開いたファイル
         MyBase.Document = New Document
         ' The loaded text is marked clean and its undo history is cleared, so opening counts
         ' neither as a change nor as an undoable step.
-        MyBase.Document.Text = 現在のファイル.開く(ファイルのフルパス名, 文字コード)
+        MyBase.Document.Text = 開いたテキスト
         MyBase.Document.IsDirty = False
         MyBase.Document.ClearHistory()
         ' The handler is attached after loading, so opening raises no 改変状況が変わった event.
