@@ -180,6 +180,11 @@ Public Class 文書フォームTests
             Assert.Contains(" * - ", f.Text)
             実行(f, "act保存")
             Assert.Equal(New Byte() {&HEF, &HBB, &HBF}.Concat(Text.Encoding.UTF8.GetBytes("漢字の文章です")), IO.File.ReadAllBytes(パス))
+
+            ' Read again as UTF-8 with BOM, a file without one keeps its first character.
+            IO.File.WriteAllText(パス, "漢字", New Text.UTF8Encoding(False))
+            項目(非公開(Of 読み直し選択メニュー)(f, "mnu読み直す").DropDownItems, 文字コードクラス.UTF8BOM).PerformClick()
+            Assert.Equal("漢字", 編集欄(f).Text)
         Finally
             閉じる(f)
         End Try
@@ -282,6 +287,21 @@ Public Class 文書フォームTests
             f.Close()
             Application.DoEvents()
             Assert.False(f.IsDisposed)
+            ' Yes, then Cancel in Save As: the window stays with its text.
+            次の問いに答える(DialogResult.Yes)
+            Dim 保存を取り消す As New Timer With {.Interval = 100}
+            AddHandler 保存を取り消す.Tick, Sub()
+                                           For Each 窓 In Application.OpenForms.Cast(Of Form).Where(Function(w) w.Modal AndAlso w.GetType().Name <> "MessageBoxForm").ToArray()
+                                               保存を取り消す.Stop()
+                                               窓.DialogResult = DialogResult.Cancel
+                                           Next
+                                       End Sub
+            保存を取り消す.Start()
+            f.Close()
+            Application.DoEvents()
+            保存を取り消す.Dispose()
+            Assert.False(f.IsDisposed)
+            Assert.Equal("未保存", 編集欄(f).Text)
             f.Size = New Size(600, 400)
             次の問いに答える(DialogResult.No)
             ' The last window closing ends the message loop, as in Main.

@@ -113,6 +113,26 @@ Public Class 置換ダイアログTests
     End Sub
 
     <Fact>
+    Public Sub 誤った正規表現では何もせず空の一致もすべて置換し終える()
+        設定クラス.ロードする()
+        設定クラス.データ.置換ダイアログ_検索文字列 = "a("
+        設定クラス.データ.置換ダイアログ_置換文字列 = "-"
+        設定クラス.データ.置換ダイアログ_正規表現を使用するか = True
+        Using フォーム = 文書を開く("ab", 0, 0)
+            実行する(フォーム, "act置換")
+            Dim ダイアログ = CType(非公開(フォーム, "dlg置換"), Form)
+            For Each ボタン In {"btn次を検索", "btn前を検索", "btnすべて置換"}
+                押す(ダイアログ, ボタン)
+            Next
+            Assert.Equal("ab", 編集欄(フォーム).Document.Text)
+            ' An empty match moves the search one character on, as Regex.Replace does.
+            非公開(ダイアログ, "txt検索文字列").Text = "x*"
+            押す(ダイアログ, "btnすべて置換")
+            Assert.Equal("-a-b-", 編集欄(フォーム).Document.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub 文字列どおりに大文字小文字を区別して文書全体を置換する()
         設定クラス.ロードする()
         設定クラス.データ.置換ダイアログ_検索文字列 = "A.b"

@@ -98,6 +98,29 @@ Public Class 編集モードの色分けTests
         Assert.Equal("Comment", 分類(doc, "--[[ open" & vbLf & "end"))
     End Sub
 
+    <Fact>
+    Public Sub 閉じない引用符の後に円記号が続いても色分けはすぐ終わる()
+        ' The time limit turns a pattern that backtracks over the backslashes into a failure, not a hang.
+        AppDomain.CurrentDomain.SetData("REGEX_DEFAULT_MATCH_TIMEOUT", TimeSpan.FromSeconds(5))
+        Try
+            For Each 拡張子 In {".lua", ".py", ".pl", ".json"}
+                Dim doc = ファイルとして開く("円記号" & 拡張子, "x = ""a\""b"" ""C:" & New String("\"c, 40) & "x" & vbLf).Document
+                Assert.Equal(If(拡張子 = ".json", "String", "Literal01"), 分類(doc, """a\""b"""))
+            Next
+        Finally
+            AppDomain.CurrentDomain.SetData("REGEX_DEFAULT_MATCH_TIMEOUT", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub LaTeXの円記号を付けたパーセントとドルは文字のまま()
+        Dim doc = ファイルとして開く("円記号.tex", "50\% off, \$5 and \$10, $x$ \\% c" & vbLf).Document
+        Assert.Equal("Normal", 分類(doc, "% off, "))
+        Assert.Equal("Normal", 分類(doc, "5 and "))
+        Assert.Equal("LatexEquation", 分類(doc, "$x$"))
+        Assert.Equal("Comment", 分類(doc, "% c"))
+    End Sub
+
 End Class
 
 ''' <summary>Comment and uncomment the selected lines (F4, Ctrl+F4).</summary>

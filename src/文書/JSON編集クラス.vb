@@ -31,7 +31,7 @@ Namespace 文書
 				定数の一致 = 定数の一致.NextMatch()
 			End While
 
-			Dim 文字列 = New Regex("("").*?(\\.+?)*\1")
+			Dim 文字列 = New Regex("("")(?:\\.|[^\\\n])*?\1")
 			Dim 文字列の一致 = 文字列.Match(text, 開始位置, 終了位置 - 開始位置)
 			While 文字列の一致.Success
 				適用する(doc, 文字列の一致, Sgry.Azuki.CharClass.String)
@@ -40,7 +40,7 @@ Namespace 文書
 
 			' A string counts as a key only when optional whitespace and ':' follow it; group 1
 			' leaves out the colon.
-			Dim 名 = New Regex("(("").*?(\\.+?)*\2)\s*:")
+			Dim 名 = New Regex("(("")(?:\\.|[^\\\n])*?\2)\s*:")
 			Dim 名の一致 = 名.Match(text, 開始位置, 終了位置 - 開始位置)
 			While 名の一致.Success
 				適用する(doc, 名の一致.Groups(1), Sgry.Azuki.CharClass.ClassOrLabel)

@@ -18,7 +18,8 @@ Namespace 文書
 			Me.先頭記号 = "%"
 			Me.開始記号 = Nothing
 			Me.終了記号 = Nothing
-			Me.先頭の検出 = "%"
+			' A '%' after an odd number of backslashes is a character, as in 50\%.
+			Me.先頭の検出 = "(?<=(?:^|[^\\])(?:\\\\)*)%"
 			Me.開始の検出 = Nothing
 			Me.終了の検出 = Nothing
 		End Sub
@@ -30,8 +31,9 @@ Namespace 文書
 		Protected Overrides Sub 解析する(doc As Sgry.Azuki.Document, 開始位置 As Integer, 終了位置 As Integer)
 			Dim text As String = doc.Text
 
-			' Singleline lets a $...$ pair span line breaks; the lazy .*? closes at the next '$'.
-			Dim inlineMath As New System.Text.RegularExpressions.Regex("\$.*?\$", System.Text.RegularExpressions.RegexOptions.Singleline)
+			' Singleline lets a $...$ pair span line breaks; the lazy .*? closes at the next '$'. A
+			' '$' after an odd number of backslashes, as in \$5, is a character.
+			Dim inlineMath As New System.Text.RegularExpressions.Regex("(?<=(?:^|[^\\])(?:\\\\)*)\$.*?(?<=(?:^|[^\\])(?:\\\\)*)\$", System.Text.RegularExpressions.RegexOptions.Singleline)
 			Dim inlineMathMatch As System.Text.RegularExpressions.Match = inlineMath.Match(text, 開始位置, 終了位置 - 開始位置)
 			While inlineMathMatch.Success
 				適用する(doc, inlineMathMatch, Sgry.Azuki.CharClass.LatexEquation)

@@ -54,8 +54,9 @@ Namespace 文書
 			End While
 
 			' A backslash pair, including backslash-newline, does not end the string, so "a\"b" is
-			' one match.
-			Dim shortstring As New System.Text.RegularExpressions.Regex("$?(['""]).*?(\\(\r\n|\r|\n|.).*?)*\1")
+			' one match. Each character is either a pair or a plain one, so a run of backslashes
+			' is read one way only.
+			Dim shortstring As New System.Text.RegularExpressions.Regex("$?(['""])(?:\\(?:\r\n|\r|\n|.)|[^\\\n])*?\1")
 			Dim shortstringMatch As System.Text.RegularExpressions.Match = shortstring.Match(text, 開始位置, 終了位置 - 開始位置)
 			While shortstringMatch.Success
 				適用する(doc, shortstringMatch, Sgry.Azuki.CharClass.Literal01)

@@ -24,7 +24,7 @@ Namespace 文書
 		End Sub
 
 		Protected Overrides Sub 解析する(doc As Sgry.Azuki.Document, 開始位置 As Integer, 終了位置 As Integer)
-			Dim text As String = doc.GetTextInRange(開始位置, 終了位置)
+			Dim text As String = doc.Text
 
 			' 正規表現の定義
 			' 空白の行

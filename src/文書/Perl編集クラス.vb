@@ -38,7 +38,7 @@ Namespace 文書
 			End While
 
 			' Takes an optional leading backslash and a second '$', e.g. \$x, @list, $$ref.
-			Dim variable As New System.Text.RegularExpressions.Regex("\\?[\$|@]\$?\w+\b")
+			Dim variable As New System.Text.RegularExpressions.Regex("\\?[\$@]\$?\w+\b")
 			Dim variableMatch As System.Text.RegularExpressions.Match = variable.Match(text, 開始位置, 終了位置 - 開始位置)
 			While variableMatch.Success
 				適用する(doc, variableMatch, Sgry.Azuki.CharClass.Var09)
@@ -47,7 +47,7 @@ Namespace 文書
 
 			' A backslash sequence does not end the string. Strings run after variables, so a
 			' variable inside quotes takes the string colour; comments run last.
-			Dim literalString As New System.Text.RegularExpressions.Regex("(['""]).*?(\\.+?)*\1")
+			Dim literalString As New System.Text.RegularExpressions.Regex("(['""])(?:\\.|[^\\\n])*?\1")
 			Dim literalStringMatch As System.Text.RegularExpressions.Match = literalString.Match(text, 開始位置, 終了位置 - 開始位置)
 			While literalStringMatch.Success
 				適用する(doc, literalStringMatch, Sgry.Azuki.CharClass.Literal01)

@@ -33,8 +33,8 @@ Namespace 文書
 			' with the name that follows.
 			Dim words As String() = New String() {
 				"and", "as", "assert", "break", "continue", "del", "elif", "else", "except", "finally", "for", "from",
-				"global", "if", "import", "in", "lambda", "nonlocal", "not", "or", "pass", "raise", "return", "try",
-				"while", "with"
+				"global", "if", "import", "in", "is", "lambda", "nonlocal", "not", "or", "pass", "raise", "return", "try",
+				"while", "with", "yield"
 			}
 			Dim python As New System.Text.RegularExpressions.Regex("\b(" & String.Join("|"c, words) & ")\b")
 			Dim keywordMatch As System.Text.RegularExpressions.Match = python.Match(text, 開始位置, 終了位置 - 開始位置)
@@ -71,7 +71,7 @@ Namespace 文書
 			End While
 
 			' Single-line string; a backslash pair, including backslash-newline, does not end it.
-			Dim shortstring As New System.Text.RegularExpressions.Regex("(['""]).*?(\\(\r\n|\r|\n|.).*?)*\1")
+			Dim shortstring As New System.Text.RegularExpressions.Regex("(['""])(?:\\(?:\r\n|\r|\n|.)|[^\\\n])*?\1")
 			Dim shortstringMatch As System.Text.RegularExpressions.Match = shortstring.Match(text, 開始位置, 終了位置 - 開始位置)
 			While shortstringMatch.Success
 				適用する(doc, shortstringMatch, Sgry.Azuki.CharClass.Literal01)

@@ -21,15 +21,15 @@ Namespace 文書
             'キーワード
             Dim kwd = New String() {
             "BEGIN", "class", "ensure", "nil", "self", "when", "END", "def",
-            "false", "not", "super", "while", "alias", "defined?", "for", "or",
+            "false", "not", "super", "while", "alias", "defined\?", "for", "or",
             "then", "yield", "and", "do", "if", "redo", "true", "__LINE__",
             "begin", "else", "in", "rescue", "undef", "__FILE__", "break", "elsif",
             "module", "retry", "unless", "__ENCODING__", "case", "end", "next", "return",
             "until"}
             ' Word boundaries keep keywords from matching inside longer names: "end" is found in
-            ' "x end" but not in "endpoint".
+            ' "x end" but not in "endpoint". (?!\w) ends "defined?" too, which \b would not.
             Dim キーワードの検出 As New Text.RegularExpressions.Regex(
-            "\b(" & String.Join("|", kwd) & ")\b")
+            "\b(" & String.Join("|", kwd) & ")(?!\w)")
             一致 = キーワードの検出.Match(本文, 開始位置, 終了位置 - 開始位置)
             Do While 一致.Success
                 編集モードクラス.適用する(doc, 一致, Sgry.Azuki.CharClass.Syntax1)

@@ -290,9 +290,9 @@ Public Class 文書フォーム
     End Sub
 
     ''' <summary>
-    ''' Returns True when the text is unmodified or the user answers Yes or No. Cancel, or closing
-    ''' the box, returns False. Yes runs the save action, which falls back to Save As when the file
-    ''' does not exist yet.
+    ''' Returns True when the text is unmodified or the user answers No, or Yes and the save went
+    ''' through. Cancel, closing the box, or a save that was cancelled or failed returns False. Yes
+    ''' runs the save action, which falls back to Save As when the file does not exist yet.
     ''' </summary>
     Private Function ファイルを閉じてよいか確認する() As Boolean
         If Me.txt編集.改変されたか = False Then
@@ -302,7 +302,7 @@ Public Class 文書フォーム
         Select Case MessageBox.Show("ドキュメントの内容が変更されています。保存しますか?", "確認", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
             Case System.Windows.Forms.DialogResult.Yes
                 act保存.実行する()
-                Return True
+                Return Not Me.txt編集.改変されたか
             Case System.Windows.Forms.DialogResult.No
                 Return True
         End Select

@@ -249,7 +249,13 @@ Public Class 置換ダイアログ
         If chk正規表現を使用する.Checked = False Then
             検索文字列 = Regex.Escape(検索文字列)
         End If
-        Dim ロジェックス As New Regex(検索文字列, ロコス)
+        Dim ロジェックス As Regex
+        Try
+            ロジェックス = New Regex(検索文字列, ロコス)
+        Catch ex As ArgumentException
+            System.Media.SystemSounds.Beep.Play()
+            Return
+        End Try
         Dim 結果 As SearchResult
         If 次か Then
             ' SetSelection(Begin, End) leaves the anchor at Begin and the caret at End. Searching
@@ -330,7 +336,13 @@ Public Class 置換ダイアログ
         If chk正規表現を使用する.Checked = False Then
             検索文字列 = Regex.Escape(検索文字列)
         End If
-        Dim ロジェックス As New Regex(検索文字列, ロコス)
+        Dim ロジェックス As Regex
+        Try
+            ロジェックス = New Regex(検索文字列, ロコス)
+        Catch ex As ArgumentException
+            System.Media.SystemSounds.Beep.Play()
+            Return
+        End Try
 
         ' 検索と置換を行う。
         Dim 探索開始位置 As Integer = 選択開始位置
@@ -342,10 +354,13 @@ Public Class 置換ダイアログ
             Dim 置換後文字列 As String = 検索結果.Match.Result(txt置換文字列.Text)
             ' Searching resumes just past the inserted text so it is never matched again, and the
             ' end bound moves by the length change. For example, a 3-character match replaced by 5
-            ' characters raises the end by 2.
+            ' characters raises the end by 2. After an empty match it resumes one character on, as
+            ' Regex.Replace does, and stops once that passes the end of the range.
             txt編集.Document.Replace(置換後文字列, 検索結果.Begin, 検索結果.End)
             探索開始位置 = 検索結果.Begin + 置換後文字列.Length
             選択終了位置 += 置換後文字列.Length - (検索結果.End - 検索結果.Begin)
+            If 検索結果.Begin = 検索結果.End Then 探索開始位置 += 1
+            If 探索開始位置 > 選択終了位置 Then Exit Do
             検索結果 = txt編集.Document.FindNext(ロジェックス, 探索開始位置)
         Loop
     End Sub
