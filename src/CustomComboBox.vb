@@ -40,11 +40,13 @@ Public Class CustomComboBox : Inherits ComboBox
     Protected Overrides Sub OnSelectedIndexChanged(ByVal e As System.EventArgs)
         MyBase.OnSelectedIndexChanged(e)
         ' A change of SelectedIndex to an equal item raises nothing. A real change raises both
-        ' events, and the second is still gated by the text snapshot.
+        ' events, and the second is still gated by the text snapshot, which then takes the new
+        ' text so that leaving the box does not confirm the same change again.
         If Not Object.Equals(さっきの選択アイテム, SelectedItem) Then 'インデックスが変わっても同じアイテムを指してる場合もあり
             さっきの選択アイテム = SelectedItem
             選択が変更されたイベントを発生させる()
             テキストの変更が確定されたイベントを発生させる()
+            さっきの値 = Text
         End If
     End Sub
 
@@ -105,7 +107,7 @@ Public Class CustomComboBox : Inherits ComboBox
             If value = "" AndAlso プロンプト表示中か Then
                 プロンプト表示中か = False
             End If
-            If value <> "" AndAlso MyBase.Text = "" Then
+            If value <> "" AndAlso (MyBase.Text = "" OrElse プロンプト表示中か) Then
                 プロンプト表示中か = True
             End If
         End Set
@@ -166,7 +168,8 @@ Public Class CustomComboBox : Inherits ComboBox
                     プロンプト表示中か = True
                 End If
             End If
-            MyBase.Text = value
+            ' While the prompt shows, MyBase.Text holds it, so an empty value leaves it there.
+            If Not プロンプト表示中か Then MyBase.Text = value
         End Set
     End Property
 

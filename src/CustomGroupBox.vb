@@ -55,12 +55,18 @@ Public Class CustomGroupBox
     Public Event チェックが変更された As チェックが変更されたEventHandler
 
     ''' <summary>
-    ''' Each CustomRadioButton is subscribed as it is added to Controls. Other control types are
-    ''' ignored.
+    ''' Each CustomRadioButton is subscribed as it is added to Controls and unsubscribed as it is
+    ''' removed. Other control types are ignored.
     ''' </summary>
     Private Sub CustomGroupBox_ControlAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.ControlEventArgs) Handles Me.ControlAdded
         If TypeOf e.Control Is CustomRadioButton Then
             AddHandler DirectCast(e.Control, CustomRadioButton).CheckedChanged, AddressOf RadioButton_CheckedChanged
+        End If
+    End Sub
+
+    Private Sub CustomGroupBox_ControlRemoved(ByVal sender As Object, ByVal e As System.Windows.Forms.ControlEventArgs) Handles Me.ControlRemoved
+        If TypeOf e.Control Is CustomRadioButton Then
+            RemoveHandler DirectCast(e.Control, CustomRadioButton).CheckedChanged, AddressOf RadioButton_CheckedChanged
         End If
     End Sub
 

@@ -96,7 +96,9 @@ Public Class CustomListView
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
         MyBase.WndProc(m)
         If プロンプトを表示するか AndAlso m.Msg = WM_PAINT Then
-            Me.OnPaint(New PaintEventArgs(CreateGraphics(), Bounds))
+            Using g As Graphics = CreateGraphics()
+                Me.OnPaint(New PaintEventArgs(g, Bounds))
+            End Using
         End If
     End Sub
 
@@ -157,7 +159,7 @@ Public Class CustomListView
             ' outside the header.
             If pos.X - (left_edge - width) < 8 Then
                 Return column_index - 1
-            ElseIf left_edge - pos.X < 1 Then
+            ElseIf left_edge - pos.X < 0 Then
                 Return -2
             Else
                 Return column_index

@@ -15,7 +15,9 @@ Partial Public Class CustomPictureBox
 		g.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
 		g.DrawImage(画像, 0, 0, bm.Width, bm.Height)
 		End Using
+		Dim 前の画像 As Image = Me.Image
 		Me.Image = bm
+		If 前の画像 IsNot Nothing Then 前の画像.Dispose()
 	End Sub
 
 	Public Overloads Sub 表示する(ByVal アイコン As Icon, ByVal サイズ As Integer)
@@ -28,6 +30,8 @@ Partial Public Class CustomPictureBox
 			g.DrawIcon(ic, New Rectangle(0, 0, Me.Width, Me.Height))
 		End Using
 		End Using
+		Dim 前の画像 As Image = Me.Image
 		Me.Image = bm
+		If 前の画像 IsNot Nothing Then 前の画像.Dispose()
 	End Sub
 End Class

@@ -91,13 +91,17 @@ Public Class CustomTextBox
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
         MyBase.WndProc(m)
         If m.Msg = &HF Then
-            Me.OnPaint(New PaintEventArgs(CreateGraphics(), Bounds))
+            Using g As Graphics = CreateGraphics()
+                Me.OnPaint(New PaintEventArgs(g, Bounds))
+            End Using
         End If
     End Sub
 
     Protected Overrides Sub OnLostFocus(ByVal e As System.EventArgs)
         ' Focus decides whether the hint shows, so it is redrawn as soon as focus goes.
-        Me.OnPaint(New PaintEventArgs(CreateGraphics(), Bounds))
+        Using g As Graphics = CreateGraphics()
+            Me.OnPaint(New PaintEventArgs(g, Bounds))
+        End Using
         MyBase.OnLostFocus(e)
     End Sub
 

@@ -28,16 +28,18 @@ Public Class 個別ダイアログ
     ''' コントロールボックスの「閉じる」ボタンで閉じられる場合はキャンセルし、隠す。
     ''' </summary>
     Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
+        ' Close reasons other than the user's, such as shutdown or the owner closing, proceed
+        ' unless a FormClosing handler cancels them.
+        If e.CloseReason <> CloseReason.UserClosing Then
+            e.Cancel = False
+        End If
         MyBase.OnFormClosing(e)
-        ' Only a close by the user becomes a hide, so the form survives to be shown again. Other
-        ' close reasons, such as shutdown or the owner closing, proceed.
+        ' Only a close by the user becomes a hide, so the form survives to be shown again.
         If e.CloseReason = CloseReason.UserClosing Then
             e.Cancel = True
             Me.Hide()
             ' ダイアログの場合はどうしていいのか知りません
-            Me.Owner.Activate()
-        Else
-            e.Cancel = False
+            If Me.Owner IsNot Nothing Then Me.Owner.Activate()
         End If
     End Sub
 

@@ -44,17 +44,16 @@ Public Class 整数選択ボックス : Inherits CustomComboBox
 
     Private Function 文字列から値へ(ByVal 文字列 As String) As Integer
         If IsNumeric(文字列) Then
-            ' IsNumeric accepts decimal text, which the String-to-Integer conversion rounds rather
-            ' than rejects. Numeric text beyond Integer range passes IsNumeric and then throws
-            ' OverflowException.
-            Dim 解析後の値 As Integer = 文字列
+            ' IsNumeric accepts decimal text, which is rounded rather than rejected. The text is
+            ' read as a Double, so numeric text beyond Integer range is clamped too.
+            Dim 解析後の値 As Double = 文字列
             If 解析後の値 < 最小値 Then
                 解析後の値 = 最小値
             End If
             If 解析後の値 > 最大値 Then
                 解析後の値 = 最大値
             End If
-            Return 解析後の値
+            Return CInt(解析後の値)
         Else
             Return 既定値
         End If

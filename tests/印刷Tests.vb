@@ -78,6 +78,14 @@ Public Class 印刷Tests
                 非公開を呼ぶ(余白, "テキストの変更が確定されたイベントを発生させる")
             Next
             Assert.Equal(1, ページを要求する(ダイアログ, 99))
+
+            ' Picking another font size confirms it once; leaving the box does not confirm it again.
+            Dim サイズ = 非公開(Of フォントサイズ選択ボックス)(ダイアログ, "cboフォントサイズ")
+            Dim 確定 = 0
+            AddHandler サイズ.テキストの変更が確定された, Sub() 確定 += 1
+            サイズ.SelectedItem = 14
+            非公開を呼ぶ(サイズ, "OnValidated", EventArgs.Empty)
+            Assert.Equal(1, 確定)
         Finally
             ダイアログ.Owner.Close()
         End Try

@@ -35,6 +35,8 @@ Public Class 環境設定Tests
             Dim d = メニューから開く(Of 環境設定ダイアログ)(f, "環境設定")
             部品(Of CheckBox)(d, "chkツールバーを表示する").Checked = False
             部品(Of 整数上下ボックス)(d, "updタブ幅").選択された値 = 4
+            ' A number past Integer's range is held to the box's maximum.
+            部品(Of 整数選択ボックス)(d, "cboサーバーのポート番号").Text = "99999999999"
             部品(Of Button)(d, "btnOK").PerformClick()
             Application.DoEvents()
             Assert.True(d.IsDisposed)
@@ -42,6 +44,7 @@ Public Class 環境設定Tests
             Assert.Equal(4, 設定クラス.データ.タブ幅)
             Assert.False(部品(Of ToolStrip)(f, "stpツール").Visible)
             Assert.Equal(4, 部品(Of 編集ボックス)(f, "txt編集").View.TabWidth)
+            Assert.Equal(65535, 設定クラス.データ.サーバーのポート番号)
         Finally
             閉じる(f)
         End Try
@@ -155,14 +158,18 @@ Public Class 関連付けTests
             行 = 環境設定Tests.部品(Of Control)(d, "pnl拡張子").Controls.OfType(Of 拡張子コントロール).
                 First(Function(c) 環境設定Tests.部品(Of CheckBox)(c, "chk拡張子").Text = 拡張子)
             Assert.True(環境設定Tests.部品(Of CheckBox)(行, "chk拡張子").Checked)
+            ' A subkey that another program keeps under the extension outlives the reset.
+            Registry.CurrentUser.CreateSubKey("Software\Classes\" & 拡張子 & "\OpenWithProgids").Close()
             行.リセットする()
             Assert.False(環境設定Tests.部品(Of CheckBox)(行, "chk拡張子").Checked)
             Assert.Null(既定値(タイプ))
-            Assert.Equal(拡張子の既定値, 既定値(拡張子))
+            Assert.Equal(If(拡張子の既定値, ""), 既定値(拡張子))
+            Assert.Equal("", 既定値(拡張子 & "\OpenWithProgids"))
             d.Close()
         Finally
             Using クラス = Registry.CurrentUser.OpenSubKey("Software\Classes", True)
                 クラス.DeleteSubKeyTree(タイプ, False)
+                クラス.DeleteSubKeyTree(拡張子 & "\OpenWithProgids", False)
                 If 拡張子の既定値 Is Nothing Then クラス.DeleteSubKeyTree(拡張子, False)
             End Using
             If 新しいキー IsNot Nothing Then Registry.CurrentUser.DeleteSubKeyTree(新しいキー, False)

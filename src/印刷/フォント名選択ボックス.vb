@@ -31,12 +31,13 @@ Public Class フォント名選択ボックス
 
     Public Sub 初期化する()
         Items.Clear()
-        Dim フォントコレクション As New InstalledFontCollection
-        For Each 一つのフォント As FontFamily In フォントコレクション.Families
-            ' Value and display are both the family name, so setting by name matches what the user
-            ' sees.
-            Items.Add(New 項目(一つのフォント.Name, 一つのフォント.Name))
-        Next
+        Using フォントコレクション As New InstalledFontCollection
+            For Each 一つのフォント As FontFamily In フォントコレクション.Families
+                ' Value and display are both the family name, so setting by name matches what the
+                ' user sees.
+                Items.Add(New 項目(一つのフォント.Name, 一つのフォント.Name))
+            Next
+        End Using
     End Sub
 
     <ComponentModel.Browsable(False), ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)> _

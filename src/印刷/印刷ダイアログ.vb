@@ -211,6 +211,7 @@ Public Class 印刷ダイアログ
     Private Sub 印刷ドキュメント_BeginPrint(ByVal sender As Object, ByVal e As PrintEventArgs) Handles 印刷ドキュメント.BeginPrint
 
         '印刷を開始します。
+        If Me.印刷するフォント IsNot Nothing Then Me.印刷するフォント.Dispose()
         Me.印刷するフォント = New Font(Me.cboフォント名.選択されたフォント名, CSng(Me.cboフォントサイズ.選択されたフォントサイズ))
         If Me.chk選択した範囲のみ.Checked Then
             Me.印刷するテキスト = Me.txt編集.GetSelectedText()

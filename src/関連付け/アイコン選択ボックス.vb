@@ -34,8 +34,9 @@ Public Class アイコン選択ボックス
                 For Each 一つのファイル As String In Directory.GetFiles(IO.Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), "icon"), "*.ico")
                     ' Asking for the scaled 16 size picks the closest image stored in the .ico
                     ' file.
-                    Dim アイコン As New Icon(一つのファイル, ScaleX(16), ScaleY(16))
-                    イメージリストの控え.Images.Add(一つのファイル, アイコン)
+                    Using アイコン As New Icon(一つのファイル, ScaleX(16), ScaleY(16))
+                        イメージリストの控え.Images.Add(一つのファイル, アイコン)
+                    End Using
                 Next
             End If
             Return イメージリストの控え
@@ -130,6 +131,7 @@ Public Class アイコン選択ボックス
         Using 文字ブラシ As New SolidBrush(文字色)
             e.Graphics.DrawString(文字, e.Font, 文字ブラシ, 表示ボックス, 整形)
         End Using
+        整形.Dispose()
     End Sub
 End Class
 End Namespace

@@ -10,8 +10,13 @@ Partial Public Class 拡張子コンテナー
         ' Leaves the same margin below the last row as above the first once scrolling is enabled.
         Me.AutoScrollMargin = New Size(0, margin)
 
-        ' Clearing first lets this run again without stacking a second set of rows.
+        ' Clearing first lets this run again without stacking a second set of rows; the old rows
+        ' are disposed.
+        Dim 古い行 = Me.Controls.Cast(Of Control)().ToArray()
         Me.Controls.Clear()
+        For Each 行 In 古い行
+            行.Dispose()
+        Next
         Dim 拡張子リスト = 既定のプロパティリストを作る()
         Dim index As Integer = 0
         For Each p In 拡張子リスト

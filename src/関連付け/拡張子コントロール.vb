@@ -217,7 +217,7 @@ Partial Public Class 拡張子コントロール
 
     ''' <summary>
     ''' Both copies of the type are removed and the backup is restored. The extension key is deleted
-    ''' only when it has no default value and no other named values left.
+    ''' only when it has no default value, no other named values and no subkeys left.
     ''' </summary>
     Private Shared Sub レジストリから登録を削除する(拡張子 As String, ファイルタイプ As String)
         Using cls As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Classes", True)
@@ -239,7 +239,7 @@ Partial Public Class 拡張子コントロール
                             sbk.DeleteValue("")
                         End If
                     End If
-                    If sbk.既定値を読む() = "" AndAlso Not sbk.GetValueNames.Where(Function(n As String) n <> "").Any Then
+                    If sbk.既定値を読む() = "" AndAlso Not sbk.GetValueNames.Where(Function(n As String) n <> "").Any AndAlso sbk.SubKeyCount = 0 Then
                         拡張子の必要性がなくなる = True
                         Exit Try
                     End If
