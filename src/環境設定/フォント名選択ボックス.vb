@@ -7,10 +7,11 @@ Public Class フォント名選択ボックス
     ''' </summary>
     Sub 初期化する()
         Items.Clear()
-        Dim IFC As New System.Drawing.Text.InstalledFontCollection()
-        For Each フォントファミリー As System.Drawing.FontFamily In IFC.Families
-            Items.Add(New 項目(フォントファミリー.Name, フォントファミリー.Name))
-        Next
+        Using IFC As New System.Drawing.Text.InstalledFontCollection()
+            For Each フォントファミリー As System.Drawing.FontFamily In IFC.Families
+                Items.Add(New 項目(フォントファミリー.Name, フォントファミリー.Name))
+            Next
+        End Using
     End Sub
 
     <System.ComponentModel.Browsable(False)>
