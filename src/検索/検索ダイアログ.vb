@@ -57,7 +57,7 @@ Public Class 検索ダイアログ
         ' Hiding the dialog removes every highlight.
         Me.マークを解除する()
     End Sub
-    Private Sub 置換ダイアログ_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub 検索ダイアログ_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         '設定データを保存する
         設定クラス.データ.検索ダイアログ_Location = Location
         設定クラス.データ.検索ダイアログ_検索文字列 = txt検索文字列.Text

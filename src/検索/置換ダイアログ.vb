@@ -199,18 +199,18 @@ Public Class 置換ダイアログ
         txt編集.Document.WatchPatterns.Unregister(0)
         txt編集.Document.Unmark(0, txt編集.Document.Length, 0)
 
-        Dim ロコス As RegexOptions = RegexOptions.None
+        Dim オプション As RegexOptions = RegexOptions.None
         If chk大文字と小文字を区別する.Checked = False Then
-            ロコス = RegexOptions.IgnoreCase
+            オプション = RegexOptions.IgnoreCase
         End If
         Dim 検索文字列 As String = txt検索文字列.Text
         If chk正規表現を使用する.Checked = False Then
             検索文字列 = Regex.Escape(検索文字列)
         End If
         ' An invalid pattern typed with regular expressions on throws here. 状態を更新する catches it.
-        Dim ロジェックス As New Regex(検索文字列, ロコス)
-        Dim ワッチパタン As New WatchPattern(0, ロジェックス)
-        txt編集.Document.WatchPatterns.Register(ワッチパタン)
+        Dim 正規表現 As New Regex(検索文字列, オプション)
+        Dim パターン As New WatchPattern(0, 正規表現)
+        txt編集.Document.WatchPatterns.Register(パターン)
         txt編集.Invalidate()
     End Sub
 
@@ -238,20 +238,20 @@ Public Class 置換ダイアログ
 
 
     Private Sub 検索する(ByVal 次か As Boolean)
-        Dim ロコス As RegexOptions = RegexOptions.None
+        Dim オプション As RegexOptions = RegexOptions.None
         If chk大文字と小文字を区別する.Checked = False Then
-            ロコス = ロコス Or RegexOptions.IgnoreCase
+            オプション = オプション Or RegexOptions.IgnoreCase
         End If
         If 次か = False Then
-            ロコス = ロコス Or RegexOptions.RightToLeft
+            オプション = オプション Or RegexOptions.RightToLeft
         End If
         Dim 検索文字列 As String = txt検索文字列.Text
         If chk正規表現を使用する.Checked = False Then
             検索文字列 = Regex.Escape(検索文字列)
         End If
-        Dim ロジェックス As Regex
+        Dim 正規表現 As Regex
         Try
-            ロジェックス = New Regex(検索文字列, ロコス)
+            正規表現 = New Regex(検索文字列, オプション)
         Catch ex As ArgumentException
             System.Media.SystemSounds.Beep.Play()
             Return
@@ -262,12 +262,12 @@ Public Class 置換ダイアログ
             ' forward from the caret therefore skips the match already selected. For example, with
             ' selection 10–13 the search starts at 13.
             Dim 探索開始位置 As Integer = txt編集.Document.CaretIndex
-            結果 = txt編集.Document.FindNext(ロジェックス, 探索開始位置)
+            結果 = txt編集.Document.FindNext(正規表現, 探索開始位置)
         Else
             ' Searching back from the anchor likewise excludes the match that is currently
             ' selected.
             Dim 探索開始位置 As Integer = txt編集.Document.AnchorIndex
-            結果 = txt編集.Document.FindPrev(ロジェックス, 探索開始位置)
+            結果 = txt編集.Document.FindPrev(正規表現, 探索開始位置)
         End If
         If 結果 IsNot Nothing Then
             txt編集.Document.SetSelection(結果.Begin, 結果.End)
@@ -328,17 +328,17 @@ Public Class 置換ダイアログ
         End If
 
         ' 検索を行う正規表現を作る。
-        Dim ロコス As RegexOptions = RegexOptions.None
+        Dim オプション As RegexOptions = RegexOptions.None
         If chk大文字と小文字を区別する.Checked = False Then
-            ロコス = ロコス Or RegexOptions.IgnoreCase
+            オプション = オプション Or RegexOptions.IgnoreCase
         End If
         Dim 検索文字列 As String = txt検索文字列.Text
         If chk正規表現を使用する.Checked = False Then
             検索文字列 = Regex.Escape(検索文字列)
         End If
-        Dim ロジェックス As Regex
+        Dim 正規表現 As Regex
         Try
-            ロジェックス = New Regex(検索文字列, ロコス)
+            正規表現 = New Regex(検索文字列, オプション)
         Catch ex As ArgumentException
             System.Media.SystemSounds.Beep.Play()
             Return
@@ -346,7 +346,7 @@ Public Class 置換ダイアログ
 
         ' 検索と置換を行う。
         Dim 探索開始位置 As Integer = 選択開始位置
-        Dim 検索結果 As SearchResult = txt編集.Document.FindNext(ロジェックス, 探索開始位置)
+        Dim 検索結果 As SearchResult = txt編集.Document.FindNext(正規表現, 探索開始位置)
         ' A match that runs past the end of the range stops the loop, even if it starts inside the
         ' range.
         Do While 検索結果 IsNot Nothing AndAlso
@@ -361,7 +361,7 @@ Public Class 置換ダイアログ
             選択終了位置 += 置換後文字列.Length - (検索結果.End - 検索結果.Begin)
             If 検索結果.Begin = 検索結果.End Then 探索開始位置 += 1
             If 探索開始位置 > 選択終了位置 Then Exit Do
-            検索結果 = txt編集.Document.FindNext(ロジェックス, 探索開始位置)
+            検索結果 = txt編集.Document.FindNext(正規表現, 探索開始位置)
         Loop
     End Sub
 
