@@ -84,10 +84,10 @@ Public Class 漢字チェックダイアログ
     Private Sub マークを更新する(範囲外の漢字 As String)
 
         ' すでに登録されたマークをすべて解除する
-        Me.txt編集.Document.WatchPatterns.Unregister(1)
+        Me.txt編集.Document.WatchPatterns.Unregister(文書.編集ボックス.マークID型.範囲外の漢字)
         ' Unregistering the pattern does not remove marks already applied. This also clears id 1
         ' over the whole document, the same id the new pattern registers below.
-        Me.txt編集.Document.Unmark(0, Me.txt編集.Document.Length, 1)
+        Me.txt編集.Document.Unmark(0, Me.txt編集.Document.Length, 文書.編集ボックス.マークID型.範囲外の漢字)
 
         ' Nothing or empty only clears the marks. Otherwise each escaped character joins one
         ' character class, so "漢字" matches either 漢 or 字 on its own.
@@ -97,7 +97,7 @@ Public Class 漢字チェックダイアログ
             Dim 正規表現 As New System.Text.RegularExpressions.Regex("[" & System.Text.RegularExpressions.Regex.Escape(範囲外の漢字) & "]")
 
             ' 検索実行のためのオブジェクトを生成する
-            Dim ウォッチパターン As New Sgry.Azuki.WatchPattern(1, 正規表現)
+            Dim ウォッチパターン As New Sgry.Azuki.WatchPattern(文書.編集ボックス.マークID型.範囲外の漢字, 正規表現)
 
             ' 正規表現に合致する文字列にマークを付けるように登録する
             Me.txt編集.Document.WatchPatterns.Register(ウォッチパターン)

@@ -108,8 +108,8 @@ Public Class 検索ダイアログ
     Private Sub マークを登録する()
         ' Watch pattern and mark id 0 are removed before the new pattern is registered. Without
         ' this, the highlights of earlier phrases would remain.
-        Me.txt編集.Document.WatchPatterns.Unregister(0)
-        Me.txt編集.Document.Unmark(0, Me.txt編集.Document.Length, 0)
+        Me.txt編集.Document.WatchPatterns.Unregister(文書.編集ボックス.マークID型.検索結果)
+        Me.txt編集.Document.Unmark(0, Me.txt編集.Document.Length, 文書.編集ボックス.マークID型.検索結果)
         Dim オプション As RegexOptions = RegexOptions.None
         If Me.chk大文字と小文字を区別する.Checked = False Then
             オプション = RegexOptions.IgnoreCase
@@ -121,13 +121,13 @@ Public Class 検索ダイアログ
             検索文字列 = Regex.Escape(検索文字列)
         End If
         Dim 正規表現 As New Regex(検索文字列, オプション)
-        Dim パターン As New Sgry.Azuki.WatchPattern(0, 正規表現)
+        Dim パターン As New Sgry.Azuki.WatchPattern(文書.編集ボックス.マークID型.検索結果, 正規表現)
         Me.txt編集.Document.WatchPatterns.Register(パターン)
         Me.txt編集.Invalidate()
     End Sub
     Private Sub マークを解除する()
-        Me.txt編集.Document.WatchPatterns.Unregister(0)
-        Me.txt編集.Document.Unmark(0, Me.txt編集.Document.Length, 0)
+        Me.txt編集.Document.WatchPatterns.Unregister(文書.編集ボックス.マークID型.検索結果)
+        Me.txt編集.Document.Unmark(0, Me.txt編集.Document.Length, 文書.編集ボックス.マークID型.検索結果)
         Me.txt編集.Invalidate()
     End Sub
 

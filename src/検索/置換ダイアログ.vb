@@ -196,8 +196,8 @@ Public Class 置換ダイアログ
     Private Sub マークを登録する()
         ' Watch pattern and mark ID 0 belong to this dialog. The old ones are cleared first so
         ' highlights from the previous search text do not remain.
-        txt編集.Document.WatchPatterns.Unregister(0)
-        txt編集.Document.Unmark(0, txt編集.Document.Length, 0)
+        txt編集.Document.WatchPatterns.Unregister(文書.編集ボックス.マークID型.検索結果)
+        txt編集.Document.Unmark(0, txt編集.Document.Length, 文書.編集ボックス.マークID型.検索結果)
 
         Dim オプション As RegexOptions = RegexOptions.None
         If chk大文字と小文字を区別する.Checked = False Then
@@ -209,15 +209,15 @@ Public Class 置換ダイアログ
         End If
         ' An invalid pattern typed with regular expressions on throws here. 状態を更新する catches it.
         Dim 正規表現 As New Regex(検索文字列, オプション)
-        Dim パターン As New WatchPattern(0, 正規表現)
+        Dim パターン As New WatchPattern(文書.編集ボックス.マークID型.検索結果, 正規表現)
         txt編集.Document.WatchPatterns.Register(パターン)
         txt編集.Invalidate()
     End Sub
 
 
     Private Sub マークを解除する()
-        txt編集.Document.WatchPatterns.Unregister(0)
-        txt編集.Document.Unmark(0, txt編集.Document.Length, 0)
+        txt編集.Document.WatchPatterns.Unregister(文書.編集ボックス.マークID型.検索結果)
+        txt編集.Document.Unmark(0, txt編集.Document.Length, 文書.編集ボックス.マークID型.検索結果)
         txt編集.Invalidate()
     End Sub
 
