@@ -27,18 +27,18 @@ Public Class 漢字チェックリスト
     Public Function 更新する(ByVal テキスト As String, ByVal 学年 As 学年クラス) As String
 
         ' 漢字データを読み込む
-        Dim 漢字データ1 As New 漢字データクラス
-        If Not 漢字データ1.ロードする Then
-            If Not 漢字データ1.既定値をロードする Then
+        Dim 漢字データ As New 漢字データクラス
+        If Not 漢字データ.ロードする Then
+            If Not 漢字データ.既定値をロードする Then
                 Throw New Exception("漢字データファイルが見つかりません。")
             End If
         End If
 
         ' 漢字ごとの学年を調べる辞書を作る（先の学年が優先）
         Dim 学年の辞書 As New Dictionary(Of String, 学年クラス)
-        For Each 学年1 In 学年クラス.学年の列挙
-            For Each 漢字 In 文字に分ける(漢字データ1(学年1))
-                If Not 学年の辞書.ContainsKey(漢字) Then 学年の辞書.Add(漢字, 学年1)
+        For Each 一つの学年 In 学年クラス.学年の列挙
+            For Each 漢字 In 文字に分ける(漢字データ(一つの学年))
+                If Not 学年の辞書.ContainsKey(漢字) Then 学年の辞書.Add(漢字, 一つの学年)
             Next
         Next
 
