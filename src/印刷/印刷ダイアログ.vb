@@ -262,7 +262,7 @@ Public Class 印刷ダイアログ
         Dim 行間 = Me.txt行間.入力された整数値 / 72.0F * 100.0F
 
         '印刷するテキストを準備します。
-        Dim 印刷するテキスト As New StringBuilder(256)
+        Dim 行のテキスト As New StringBuilder(256)
 
         '印刷します。
         Dim 印刷終了か = False
@@ -280,13 +280,13 @@ Public Class 印刷ダイアログ
             End If
 
             '現在の行位置を指定します。
-            Dim Y座標 = CSng(印刷可能範囲.Top)
+            Dim Y座標 = 印刷可能範囲.Top
 
             'ページ内の各行を処理します。
             Do Until Me.現在の文字位置 >= Me.印刷するテキスト.Length OrElse Y座標 + 行の高さ >= 印刷可能範囲.Bottom
 
                 '行中の文字を処理します。
-                印刷するテキスト.Clear()
+                行のテキスト.Clear()
                 ' A line is built one character at a time and measured after each append, so it
                 ' wraps at the first character that no longer fits.
                 Do Until Me.現在の文字位置 >= Me.印刷するテキスト.Length
@@ -302,14 +302,14 @@ Public Class 印刷ダイアログ
                     End If
 
                     '文字を追加します。
-                    印刷するテキスト.Append(ch)
+                    行のテキスト.Append(ch)
 
                     '幅を調べます。
-                    Dim サイズ = e.Graphics.MeasureString(印刷するテキスト.ToString(), Me.印刷するフォント)
+                    Dim サイズ = e.Graphics.MeasureString(行のテキスト.ToString(), Me.印刷するフォント)
 
                     'サイズの範囲内でなければ取り消します。
                     If サイズ.Width > 印刷可能範囲.Width Then
-                        印刷するテキスト.Length -= 1
+                        行のテキスト.Length -= 1
                         ' The overflowing character is dropped without advancing 現在の文字位置, so it
                         ' starts the next line.
                         Exit Do
@@ -318,7 +318,7 @@ Public Class 印刷ダイアログ
                 Loop
 
                 '印刷します。
-                If 印刷終了か Then e.Graphics.DrawString(印刷するテキスト.ToString, 印刷するフォント, Brushes.Black, 印刷可能範囲.Left, Y座標)
+                If 印刷終了か Then e.Graphics.DrawString(行のテキスト.ToString, 印刷するフォント, Brushes.Black, 印刷可能範囲.Left, Y座標)
 
                 'Y座標を更新します。
                 Y座標 += 行の高さ + 行間
