@@ -106,15 +106,15 @@ Partial Public Class 拡張子コントロール
     ''' falls back to the defaults.
     ''' </summary>
     Private Shared Function レジストリから登録内容を取得する(拡張子 As String, ファイルタイプ As String) As 拡張子のプロパティクラス
-        Using foms As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Classes")
-            If foms Is Nothing Then
+        Using cls As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Classes")
+            If cls Is Nothing Then
                 Throw New Exception("クラスのキーが見つかりません。")
             End If
 
-            Using kk1 As RegistryKey = foms.OpenSubKey(拡張子)
-                If kk1 Is Nothing Then Return Nothing
-                Dim 有効か As Boolean = (kk1.既定値を読む() = ファイルタイプ)
-                kk1.Close()
+            Using 拡張子キー As RegistryKey = cls.OpenSubKey(拡張子)
+                If 拡張子キー Is Nothing Then Return Nothing
+                Dim 有効か As Boolean = (拡張子キー.既定値を読む() = ファイルタイプ)
+                拡張子キー.Close()
 
                 Dim パス As String
                 If 有効か Then
@@ -124,20 +124,20 @@ Partial Public Class 拡張子コントロール
                 End If
 
                 Dim ファイルの説明 As String
-                Using typ As RegistryKey = foms.OpenSubKey(パス)
+                Using typ As RegistryKey = cls.OpenSubKey(パス)
                     If typ Is Nothing Then Return Nothing
                     ファイルの説明 = typ.既定値を読む()
                     typ.Close()
                 End Using
 
                 Dim アイコンの場所 As String
-                Using ico As RegistryKey = foms.OpenSubKey(パス & "\DefaultIcon")
+                Using ico As RegistryKey = cls.OpenSubKey(パス & "\DefaultIcon")
                     If ico Is Nothing Then Return Nothing
                     アイコンの場所 = ico.既定値を読む()
                     ico.Close()
                 End Using
 
-                Using shl As RegistryKey = foms.OpenSubKey(パス & "\shell")
+                Using shl As RegistryKey = cls.OpenSubKey(パス & "\shell")
                     If shl Is Nothing Then Return Nothing
                     Dim 既定の動詞名 As String = shl.既定値を読む()
                     Dim 属性 As New 拡張子のプロパティクラス(有効か, 拡張子, ファイルの説明, アイコンの場所, 既定の動詞名)
@@ -186,8 +186,7 @@ Partial Public Class 拡張子コントロール
                     ' The backed-up type is restored only if the extension points at our type, and
                     ' an association to another type is left alone.
                     If sbk.名前はあるか(バックアップ名) Then
-                        Dim s As String = sbk.値を読む(バックアップ名)
-                        sbk.既定値を書く(s)
+                        sbk.既定値を書く(sbk.値を読む(バックアップ名))
                         sbk.DeleteValue(バックアップ名)
                     Else
                         sbk.DeleteValue("")
@@ -232,8 +231,7 @@ Partial Public Class 拡張子コントロール
                 Try
                     If sbk.既定値を読む() = ファイルタイプ Then
                         If sbk.名前はあるか(バックアップ名) Then
-                            Dim s As String = sbk.値を読む(バックアップ名)
-                            sbk.既定値を書く(s)
+                            sbk.既定値を書く(sbk.値を読む(バックアップ名))
                             sbk.DeleteValue(バックアップ名)
                         Else
                             sbk.DeleteValue("")

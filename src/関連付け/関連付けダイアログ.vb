@@ -27,13 +27,13 @@ Partial Public Class 関連付けダイアログ
         pnl拡張子.リセットする()
         ' Reset edits the registry right away, so the shell is notified here even though the
         ' dialog stays open.
-        SHChangeNotify(SHCNE_ASSOCCHANGED, 0, IntPtr.Zero, IntPtr.Zero)
+        SHChangeNotify(SHCNE_ASSOCCHANGED, SHCNF_IDLIST, IntPtr.Zero, IntPtr.Zero)
     End Sub
 
     Private Sub btnOK_Click(sender As System.Object, e As System.EventArgs) Handles btnOK.Click
         pnl拡張子.セーブする()
         ' Notify only after every row has been saved, so the shell reloads the final state once.
-        SHChangeNotify(SHCNE_ASSOCCHANGED, 0, IntPtr.Zero, IntPtr.Zero)
+        SHChangeNotify(SHCNE_ASSOCCHANGED, SHCNF_IDLIST, IntPtr.Zero, IntPtr.Zero)
         Me.Close()
 
     End Sub
