@@ -11,19 +11,19 @@ Namespace 環境設定
 			Controls.Clear()
 
 			' every things
-			Dim 覆う点 As Integer = 0
+			Dim index As Integer = 0
 			' Each row sits 65 scaled pixels below the previous, e.g. third row at y = 17 + 130 at
 			' 96 DPI.
 			For Each コマンド As 文書.コマンドクラス In 文書.コマンドクラス.コマンドの列挙
 
 				' Define
-				Dim こもんどこんとろーる As New コマンドコントロール
+				Dim c As New コマンドコントロール
 
 				' Insert
-				こもんどこんとろーる.Location = New Point(Misc.ScaleX(15), 項目の高さ + Misc.ScaleY(65) * 覆う点)
-				こもんどこんとろーる.初期化する(コマンド)
-				Controls.Add(こもんどこんとろーる)
-				覆う点 += 1
+				c.Location = New Point(Misc.ScaleX(15), 項目の高さ + Misc.ScaleY(65) * index)
+				c.初期化する(コマンド)
+				Controls.Add(c)
+				index += 1
 
 			Next
 
@@ -31,14 +31,14 @@ Namespace 環境設定
 
 		Public Sub ロードする()
 			' The loop casts every child, so Controls must hold only コマンドコントロール.
-			For Each こもんどこんとろーる As コマンドコントロール In Controls
-				こもんどこんとろーる.ロードする()
+			For Each c As コマンドコントロール In Controls
+				c.ロードする()
 			Next
 		End Sub
 
 		Public Sub セーブする()
-			For Each こもんどこんとろーる As コマンドコントロール In Controls
-				こもんどこんとろーる.セーブする()
+			For Each c As コマンドコントロール In Controls
+				c.セーブする()
 			Next
 		End Sub
 

@@ -23,9 +23,9 @@ Public Class フォント名選択ボックス
         End Get
         Set(ByVal 値 As String)
             ' A name not in the list leaves the selection unchanged. The first match is selected.
-            For Each 項目1 As 項目 In Items
-                If 項目1.値 = 値 Then
-                    SelectedItem = 項目1
+            For Each 一つの項目 As 項目 In Items
+                If 一つの項目.値 = 値 Then
+                    SelectedItem = 一つの項目
                     Return
                 End If
             Next
