@@ -7,28 +7,28 @@ Public Class Misc
     Public Shared 解像度 As SizeF? = Nothing
     Public Shared Function ScaleX(ByVal Width As Integer) As Integer
         If Not 解像度.HasValue Then Return Width
-        Dim scallingFactor As Single = 解像度.Value.Width
-        If scallingFactor = 96 Then Return Width
+        Dim dpi As Single = 解像度.Value.Width
+        If dpi = 96 Then Return Width
         ' At 144 dpi, 100 becomes 100*144/96 = 150. CInt rounds to nearest, with halves going to
         ' even.
-        Return CInt(Width * scallingFactor / 96)
+        Return CInt(Width * dpi / 96)
     End Function
     Public Shared Function ScaleY(ByVal Height As Integer) As Integer
         If Not 解像度.HasValue Then Return Height
-        Dim scallingFactor As Single = 解像度.Value.Height
-        If scallingFactor = 96 Then Return Height
-        Return CInt(Height * scallingFactor / 96)
+        Dim dpi As Single = 解像度.Value.Height
+        If dpi = 96 Then Return Height
+        Return CInt(Height * dpi / 96)
     End Function
     Public Shared Function ScaleXF(ByVal Width As Single) As Single
         If Not 解像度.HasValue Then Return Width
-        Dim scallingFactor As Single = 解像度.Value.Width
-        If scallingFactor = 96 Then Return Width
-        Return Width * scallingFactor / 96
+        Dim dpi As Single = 解像度.Value.Width
+        If dpi = 96 Then Return Width
+        Return Width * dpi / 96
     End Function
     Public Shared Function ScaleYF(ByVal Height As Single) As Single
         If Not 解像度.HasValue Then Return Height
-        Dim scallingFactor As Single = 解像度.Value.Height
-        If scallingFactor = 96 Then Return Height
-        Return Height * scallingFactor / 96
+        Dim dpi As Single = 解像度.Value.Height
+        If dpi = 96 Then Return Height
+        Return Height * dpi / 96
     End Function
 End Class
