@@ -144,8 +144,7 @@ Public Class CustomTextBox
     '作った（定義した）イベントを発生させる
     Protected Overridable Sub テキストが変更されたイベントを発生させる()
         If テキスト変更イベントを発生するか Then
-            Dim tgemer As New テキストが変更された状況()
-            RaiseEvent テキストが変更された(Me, tgemer)
+            RaiseEvent テキストが変更された(Me, New テキストが変更された状況())
         End If
     End Sub
 
@@ -192,8 +191,7 @@ Public Class CustomTextBox
         ' This needs a change since focus entered or since the last confirm. さっきの値 starts as
         ' Nothing, which VB compares as equal to an empty string.
         If テキスト変更確定イベントを発生するか AndAlso Text <> さっきの値 Then
-            Dim tgemer As New テキストの変更が確定された状況()
-            RaiseEvent テキストの変更が確定された(Me, tgemer)
+            RaiseEvent テキストの変更が確定された(Me, New テキストの変更が確定された状況())
         End If
     End Sub
 

@@ -81,12 +81,12 @@ Public Class アクションクラス
     End Function
 
     Function ツールボタンを生成する() As ツールボタン
-        Dim ツールボタン1 As New ツールボタン
-        ツールボタン1.DisplayStyle = ToolStripItemDisplayStyle.Image
-        ツールボタン1.ToolTipText = テキスト
-        ツールボタン1.Image = 画像クラス.画像16x16(画像名)
-        追加する(ツールボタン1)
-        Return ツールボタン1
+        Dim ボタン As New ツールボタン
+        ボタン.DisplayStyle = ToolStripItemDisplayStyle.Image
+        ボタン.ToolTipText = テキスト
+        ボタン.Image = 画像クラス.画像16x16(画像名)
+        追加する(ボタン)
+        Return ボタン
     End Function
 
     Event Execute(ByVal sender As Object, ByVal e As System.EventArgs)
