@@ -15,7 +15,7 @@ Public Class CustomListView
         Public Right As Integer
         Public Bottom As Integer
     End Structure
-    '3. 順に必要なWindows APIの宣言を記述します。
+    '必要なWindows APIの宣言
     <Runtime.InteropServices.DllImport("user32.dll", EntryPoint:="GetDC")> _
     Private Shared Function GetDC(ByVal hWnd As IntPtr) As IntPtr
     End Function
@@ -87,7 +87,7 @@ Public Class CustomListView
         End Set
     End Property
 
-    '3. WndProcメソッドの中でWindows メッセージをフックして再描画をリクエストします
+    'WndProcメソッドの中でWindows メッセージをフックして再描画をリクエストします
     Const WM_PAINT As Integer = &HF '再描画(描画時)メッセージ
     ''' <summary>
     ''' The native list view does not call OnPaint, so the hint is drawn after each WM_PAINT. Only
@@ -102,7 +102,7 @@ Public Class CustomListView
         End If
     End Sub
 
-    '2. MyBase.OnPaintメソッドの直後で描写処理を行います
+    'MyBase.OnPaintメソッドの直後で描写処理を行います
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
         MyBase.OnPaint(e)
         If Not String.IsNullOrEmpty(プロンプト) AndAlso Items.Count = 0 Then
@@ -123,7 +123,7 @@ Public Class CustomListView
         End If
     End Sub
 
-    '1. マウスの現在の位置を調べる関数を作成します
+    'マウスの現在の位置を調べる関数
     Private Function ホットな列番号を取得する() As Integer
         'マウスの現在位置（画面座標）を取得
         Dim pos As Point = MousePosition
@@ -132,20 +132,20 @@ Public Class CustomListView
         '今回はユーザーの使用している画面に表示されているヘッダー領域を取得するために指定しているだけです。
 
         'ヘッダーの外枠の座標を取得
-        Dim RECT1 As RECT
+        Dim ヘッダーの外枠 As RECT
         ' Header bounds in screen coordinates, to compare with the mouse.
-        GetWindowRect(SendMessage(Handle, LVM_GETHEADER, IntPtr.Zero, IntPtr.Zero), RECT1)
+        GetWindowRect(SendMessage(Handle, LVM_GETHEADER, IntPtr.Zero, IntPtr.Zero), ヘッダーの外枠)
 
         '座標判断
-        If pos.X >= RECT1.Left AndAlso pos.X < RECT1.Right AndAlso _
-            pos.Y >= RECT1.Top AndAlso pos.Y < RECT1.Bottom Then
+        If pos.X >= ヘッダーの外枠.Left AndAlso pos.X < ヘッダーの外枠.Right AndAlso _
+            pos.Y >= ヘッダーの外枠.Top AndAlso pos.Y < ヘッダーの外枠.Bottom Then
             'ヘッダー1つの幅（LVM_GETCOLUMNWIDTH）
             Dim width As Integer = 0
             '開始位置を初期化
             Dim column_index As Integer = -1
             '左端のX座標（４）と比較
             Dim column_width As IntPtr
-            Dim left_edge As Integer = RECT1.Left
+            Dim left_edge As Integer = ヘッダーの外枠.Left
             ' Adds column widths in index order from the header's left edge until the sum passes
             ' the mouse.
             Do While left_edge < pos.X AndAlso column_index < Columns.Count
@@ -168,7 +168,7 @@ Public Class CustomListView
         Return -1
     End Function
 
-    '2-1. OnDrawColumnHeaderメソッドの中でカーソルが通るカラムを調べます
+    'OnDrawColumnHeaderメソッドの中でカーソルが通るカラムを調べます
     Protected Overrides Sub OnDrawColumnHeader(ByVal e As DrawListViewColumnHeaderEventArgs)
         ' Zero-width columns are hidden, so nothing is drawn for them, not even a separator.
         If e.Header.Width = 0 Then Return
