@@ -76,7 +76,7 @@ Public Class CustomAzukiControl
     Public Sub ビューの幅を更新する()
         Dim width As Integer
         ' Wrap width is the client width less one ruler unit, e.g. 800 - 10 = 790.
-        width = Me.ClientSize.Width - (Me.View.HRulerUnitWidth * 1)
+        width = Me.ClientSize.Width - Me.View.HRulerUnitWidth
         ' The assignment is skipped when the width is unchanged.
         If Me.ViewWidth <> width Then
             Me.ViewWidth = width
@@ -104,10 +104,9 @@ Public Class CustomAzukiControl
                 ' Otherwise only the first char is returned.
                 Dim t As String = Me.GetTextInRange(i, i + 2)
                 ' サロゲートペアや CR+LF だった場合はそれらも選択に含める
-                Const CR As Char = ChrW(13), LF As Char = ChrW(10)
                 Select Case True
                     Case Char.IsHighSurrogate(t(0)) : Return t        ' サロゲートペア
-                    Case t = CR + LF : Return t   ' CR+LF
+                    Case t = vbCrLf : Return t   ' CR+LF
                     Case Else : Return t(0)              ' 単なる１文字
                 End Select
             End If
