@@ -76,10 +76,10 @@ Namespace 文書
 			' 現在の文字コードを使って、読み込まれた内容から、バイト順マークを除いて、文字列化する。
 			Dim 現在のエンコード As Text.Encoding = 現在の文字コード.Encoding
 			Dim バイト順マーク As Byte() = 現在のエンコード.GetPreamble
-			Dim サロゲート文字列用のバイト順マークの長さ As Integer = If(読み込まれた内容.Take(バイト順マーク.Length).SequenceEqual(バイト順マーク), バイト順マーク.Length, 0)
+			Dim 先頭のバイト順マークの長さ As Integer = If(読み込まれた内容.Take(バイト順マーク.Length).SequenceEqual(バイト順マーク), バイト順マーク.Length, 0)
 			' Skips the preamble only where the file starts with it, e.g. 3 bytes for UTF-8 with
 			' BOM, decoding from index 3; a file read in such an encoding without it loses nothing.
-			Return 現在のエンコード.GetString(読み込まれた内容, サロゲート文字列用のバイト順マークの長さ, 読み込まれた内容.Length - サロゲート文字列用のバイト順マークの長さ)
+			Return 現在のエンコード.GetString(読み込まれた内容, 先頭のバイト順マークの長さ, 読み込まれた内容.Length - 先頭のバイト順マークの長さ)
 
 		End Function
 

@@ -45,12 +45,12 @@ Namespace 文書
         End Sub
         Public Sub AppendText([Text] As String)
             '初期化
-            Dim caret As Integer
+            Dim 末尾 As Integer
             ' Always appends at the end, wherever the user has placed the caret.
-            caret = Document.Length
+            末尾 = Document.Length
             ' Replacing the empty range Length..Length inserts at the end without deleting any
             ' existing text.
-            Document.Replace([Text], caret, caret)
+            Document.Replace([Text], 末尾, 末尾)
             'カレットが見えるようにスクロール
             ScrollToCaret()
         End Sub

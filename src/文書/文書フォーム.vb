@@ -521,13 +521,13 @@ Public Class 文書フォーム
                     End Select
                     lblテキスト情報.文字情報 = "[" & c & "] " & AscW(文字(0)).ToString("X4")
                 Case 2
-                    Dim s2 As String
+                    Dim c As String
                     If 文字 = vbCrLf Then
-                        s2 = "CRLF"
+                        c = "CRLF"
                     Else
-                        s2 = 文字
+                        c = 文字
                     End If
-                    lblテキスト情報.文字情報 = "[" & s2 & "] " & AscW(文字(0)).ToString("X4") & "+" & AscW(文字(1)).ToString("X4")
+                    lblテキスト情報.文字情報 = "[" & c & "] " & AscW(文字(0)).ToString("X4") & "+" & AscW(文字(1)).ToString("X4")
             End Select
         End If
     End Sub

@@ -319,11 +319,11 @@ Partial Public Class 編集ボックス
             ' character to test for a mark.
             If インデックス < MyBase.Document.Length Then
                 If MyBase.Document.IsMarked(インデックス, マークID型.メールアドレス) Then
-                    Dim スキーマとメールアドレス As String = MyBase.Document.GetMarkedText(インデックス, マークID型.メールアドレス)
-                    If スキーマとメールアドレス IsNot Nothing Then
+                    Dim メールアドレス As String = MyBase.Document.GetMarkedText(インデックス, マークID型.メールアドレス)
+                    If メールアドレス IsNot Nothing Then
                         ' The marked text gets the mailto: prefix so the shell opens the default
                         ' mail program.
-                        System.Diagnostics.Process.Start("mailto:" & スキーマとメールアドレス)
+                        System.Diagnostics.Process.Start("mailto:" & メールアドレス)
                     End If
                 ElseIf MyBase.Document.IsMarked(インデックス, マークID型.URL) Then
                     Dim URL As String = MyBase.Document.GetMarkedText(インデックス, マークID型.URL)
