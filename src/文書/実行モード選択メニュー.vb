@@ -10,7 +10,7 @@ Namespace 文書
             InitializeComponent()
 
             ' "(&X)" makes X the access key. For example, text 実行 with key R gives 実行(&R).
-            Me.Text = アクション.テキスト & "(&" & CType(アクション.アクセスキー, String) & ")"
+            Me.Text = アクション.テキスト & "(&" & アクション.アクセスキー & ")"
             Me.Image = 画像クラス.画像16x16(アクション.画像名)
             アクション.追加する(Me)
 

@@ -3,7 +3,7 @@ Namespace 文書
         Public Sub New(ByVal アクション As アクションクラス)
             InitializeComponent()
 
-            Me.Text = アクション.テキスト & "(&" & CType(アクション.アクセスキー, String) & ")"
+            Me.Text = アクション.テキスト & "(&" & アクション.アクセスキー & ")"
             Me.Image = 画像クラス.画像16x16(アクション.画像名)
             アクション.追加する(Me)
 
