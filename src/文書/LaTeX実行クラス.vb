@@ -324,22 +324,22 @@ Namespace 文書
                 End Select
 
                 If TypeOf ThreadArgument.コマンド Is pLaTeXコマンドクラス OrElse TypeOf ThreadArgument.コマンド Is upLaTeXコマンドクラス Then
-                    Dim 命令2 As String = コマンドクラス.dvipdfmx.命令
-                    Dim 引数2 As String = コマンドクラス.dvipdfmx.引数.パスを展開する(TeXファイルのフルパス名.Replace("\"c, "/"c))
+                    Dim dvipdfmxの命令 As String = コマンドクラス.dvipdfmx.命令
+                    Dim dvipdfmxの引数 As String = コマンドクラス.dvipdfmx.引数.パスを展開する(TeXファイルのフルパス名.Replace("\"c, "/"c))
                     Dim error_message As String = ""
                     Try
 
                         Using p As New System.Diagnostics.Process
 
                             p.StartInfo.WorkingDirectory = 作業フォルダ
-                            p.StartInfo.FileName = 命令2
-                            p.StartInfo.Arguments = 引数2
+                            p.StartInfo.FileName = dvipdfmxの命令
+                            p.StartInfo.Arguments = dvipdfmxの引数
                             p.StartInfo.UseShellExecute = False
                             p.StartInfo.RedirectStandardError = True
                             p.StartInfo.StandardErrorEncoding = コマンドクラス.dvipdfmx.出力の文字コード.Encoding
                             p.StartInfo.CreateNoWindow = True
                             If Not p.Start Then
-                                メッセージを通知する("""" & 命令2 & """ のプロセスを起動できません。")
+                                メッセージを通知する("""" & dvipdfmxの命令 & """ のプロセスを起動できません。")
                                 Return
                             End If
 
@@ -355,7 +355,7 @@ Namespace 文書
                         End Using
 
                     Catch ex As Exception
-                        メッセージを通知する("""" & 命令2 & """ のプロセスのエラーが発生しました。" & vbCrLf & ex.Message)
+                        メッセージを通知する("""" & dvipdfmxの命令 & """ のプロセスのエラーが発生しました。" & vbCrLf & ex.Message)
                         Return
 
                     End Try
@@ -862,18 +862,18 @@ Namespace 文書
 
             ' まず、 ASCII範囲をチェックする。
             ' ESC または ASCII範囲でないものを発見した場合、ASCIIのみではない。
-            Dim JISは否定されていない As Boolean = True
+            Dim ASCIIのみか As Boolean = True
             ' Stops at the first ESC or byte of 0x80 or more. If none is found, an empty array
             ' included, the text is plain ASCII and treated as UTF8 without BOM.
             For i = 0 To 長さ - 1
                 b1 = 配列(i)
                 If b1 = &H1B OrElse &H80 <= b1 Then
-                    JISは否定されていない = False
+                    ASCIIのみか = False
                     Exit For
                 End If
             Next
 
-            If JISは否定されていない Then
+            If ASCIIのみか Then
                 ' ASCIIのみの場合、UTF8で処理をする。
                 Return 文字コードクラス.UTF8
             End If
