@@ -28,7 +28,7 @@ End Sub
 Protected Sub ログを通知する(ByVal 内容 As String)
 	RaiseEvent ログがあった(内容)
 End Sub
-Public MustOverride Sub 実行する(ByVal 実行モード As 実行モードクラス, ByVal TeXファイルのフルパス名 As String, ByVal 文字コード As 文字コードクラス, ByVal テキスト As String, ByVal リモートで実行するか As Boolean)
+Public MustOverride Sub 実行する(ByVal 実行モード As 実行モードクラス, ByVal ファイルのフルパス名 As String, ByVal 文字コード As 文字コードクラス, ByVal テキスト As String, ByVal リモートで実行するか As Boolean)
 End Class
 
 ''' <summary>
@@ -67,7 +67,7 @@ Private Sub 別スレッドで実行する(ByVal obj As Object)
 				' Shell execute lets 命令 be a file or URL opened through its associated program,
 				' not only an executable.
 				Process.StartInfo.UseShellExecute = True
-				Process.StartInfo.CreateNoWindow = Not True
+				Process.StartInfo.CreateNoWindow = False
 				メッセージを通知する("命令 : " + 命令)
 				メッセージを通知する("引数 : " + 引数)
 

@@ -80,14 +80,14 @@ Public Shared ReadOnly Property 既定のLaTeX実行モード() As 実行モー�
 	End Get
 End Property
 Public Shared Function アイテムリストを作成する() As List(Of 実行モードアイテム)
-	Dim aryItems As New List(Of 実行モードアイテム)
-	For Each EditorMode In 実行モードクラス.実行モードの列挙
-		Dim DocItem As New 実行モードアイテム
-		DocItem.実行モード = EditorMode
-		DocItem.Text = EditorMode.表示名
-		aryItems.Add(DocItem)
+	Dim 選択アイテムのリスト As New List(Of 実行モードアイテム)
+	For Each 実行モード As 実行モードクラス In 実行モードクラス.実行モードの列挙
+		Dim 選択アイテム As New 実行モードアイテム
+		選択アイテム.実行モード = 実行モード
+		選択アイテム.Text = 実行モード.表示名
+		選択アイテムのリスト.Add(選択アイテム)
 	Next
-	Return aryItems
+	Return 選択アイテムのリスト
 End Function
 Public Shared Function 判定する(ByVal ファイル名 As String) As 実行モードクラス
 	Dim 拡張子 As String = System.IO.Path.GetExtension(ファイル名)
