@@ -30,7 +30,6 @@ Namespace 文書
 			' コード本文を取得
 			Dim str As String = doc.Text
 			' 【キーワード】
-			Dim keywordDetected As Integer = 0
 			Dim keywordList As String() = New String() {
 				"abstract",
 				"baremodule",
@@ -67,41 +66,38 @@ Namespace 文書
 			' The \b on each side keeps "end" from matching inside "append". It also lets "else"
 			' fail on "elseif" so the longer alternative matches.
 			Dim reKeyword = New Regex("\b(" + String.Join("|", keywordList) + ")\b")
-			Dim mt As Match = reKeyword.Match(str, 開始位置, 終了位置 - 開始位置)
-			While mt.Success
-				適用する(doc, mt, CharClass.Keyword)
-				mt = mt.NextMatch
+			Dim keywordMatch As Match = reKeyword.Match(str, 開始位置, 終了位置 - 開始位置)
+			While keywordMatch.Success
+				適用する(doc, keywordMatch, CharClass.Keyword)
+				keywordMatch = keywordMatch.NextMatch
 			End While
 			' 【定数】
-			Dim constantDetected As Integer = 0
 			Dim constantList As String() = New String() {
 				"false",
 				"true",
 				"nothing"
 			}
 			Dim reConstant As New Regex("\b(" + String.Join("|", constantList) + ")\b")
-			Dim mt2 As Match = reConstant.Match(str, 開始位置, 終了位置 - 開始位置)
-			While mt2.Success
-				適用する(doc, mt2, CharClass.Keyword2)
-				mt2 = mt2.NextMatch
+			Dim constantMatch As Match = reConstant.Match(str, 開始位置, 終了位置 - 開始位置)
+			While constantMatch.Success
+				適用する(doc, constantMatch, CharClass.Keyword2)
+				constantMatch = constantMatch.NextMatch
 			End While
 			' 【マクロ】
-			Dim macroDetected As Integer = 0
 			Dim reMacro As Regex = New Regex("@\w+")
-			Dim mt3 As Match = reMacro.Match(str, 開始位置, 終了位置 - 開始位置)
-			While mt3.Success
-				適用する(doc, mt3, CharClass.Macro)
-				mt3 = mt3.NextMatch
+			Dim macroMatch As Match = reMacro.Match(str, 開始位置, 終了位置 - 開始位置)
+			While macroMatch.Success
+				適用する(doc, macroMatch, CharClass.Macro)
+				macroMatch = macroMatch.NextMatch
 			End While
 			' 【文字列】
-			Dim stringDetected As Integer = 0
 			' There is no escape handling, so a string ends at the next quote. The lookahead
 			' rejects a pair of quotes followed by a third.
 			Dim reString As Regex = New Regex("""[^""]*?""(?!"")")
-			Dim mt5 As Match = reString.Match(str, 開始位置, 終了位置 - 開始位置)
-			While mt5.Success
-				適用する(doc, mt5, CharClass.String)
-				mt5 = mt5.NextMatch
+			Dim stringMatch As Match = reString.Match(str, 開始位置, 終了位置 - 開始位置)
+			While stringMatch.Success
+				適用する(doc, stringMatch, CharClass.String)
+				stringMatch = stringMatch.NextMatch
 			End While
 			' コメントを解析
 			コメントを解析する(doc, 開始位置, 終了位置)

@@ -27,36 +27,30 @@ Namespace 文書
 			Dim str As String = doc.Text
 
 			' 【命令】
-			Dim commandDetected As Integer = 0
-
 			' Only group 1 is coloured, which leaves the opening parenthesis for the bracket pass.
 			Dim reCommand As New Regex("\((\w+)")
-			Dim mt As Match = reCommand.Match(str, 開始位置, 終了位置 - 開始位置)
-			While mt.Success
-				適用する(doc, mt.Groups(1), CharClass.Property)
-				mt = mt.NextMatch
+			Dim commandMatch As Match = reCommand.Match(str, 開始位置, 終了位置 - 開始位置)
+			While commandMatch.Success
+				適用する(doc, commandMatch.Groups(1), CharClass.Property)
+				commandMatch = commandMatch.NextMatch
 			End While
 
 			' 【文字フラグ】
-			Dim charFlagDetected As Integer = 0
-
 			' The lookbehind skips a letter that follows a lone C, such as the R in "C R". It
 			' cannot see text before the range start.
 			Dim reCharFlag As New Regex("(?<!\bC\s+)\b[RDOHC]\b")
-			Dim mt2 As Match = reCharFlag.Match(str, 開始位置, 終了位置 - 開始位置)
-			While mt2.Success
-				適用する(doc, mt2.Groups(0), CharClass.Type)
-				mt2 = mt2.NextMatch
+			Dim charFlagMatch As Match = reCharFlag.Match(str, 開始位置, 終了位置 - 開始位置)
+			While charFlagMatch.Success
+				適用する(doc, charFlagMatch.Groups(0), CharClass.Type)
+				charFlagMatch = charFlagMatch.NextMatch
 			End While
 
 			' 【括弧】
-			Dim bracketDetected As Integer = 0
-
 			Dim reBracket As New Regex("[\(\)]")
-			Dim mt5 As Match = reBracket.Match(str, 開始位置, 終了位置 - 開始位置)
-			While mt5.Success
-				適用する(doc, mt5, CharClass.Bracket)
-				mt5 = mt5.NextMatch
+			Dim bracketMatch As Match = reBracket.Match(str, 開始位置, 終了位置 - 開始位置)
+			While bracketMatch.Success
+				適用する(doc, bracketMatch, CharClass.Bracket)
+				bracketMatch = bracketMatch.NextMatch
 			End While
 
 			コメントを解析する(doc, 開始位置, 終了位置)
