@@ -39,8 +39,8 @@ Namespace 文書
 			Dim words As String() = New String() {
 				"and", "break", "do", "else", "elseif", "end", "false", "for", "function", "if", "in", "local", "nil", "not", "or", "repeat", "return", "then", "true", "until", "while"
 			}
-			Dim Lua As New System.Text.RegularExpressions.Regex("\b(" & String.Join("|"c, words) & ")\b")
-			Dim keywordMatch As System.Text.RegularExpressions.Match = Lua.Match(text, 開始位置, 終了位置 - 開始位置)
+			Dim keyword As New System.Text.RegularExpressions.Regex("\b(" & String.Join("|"c, words) & ")\b")
+			Dim keywordMatch As System.Text.RegularExpressions.Match = keyword.Match(text, 開始位置, 終了位置 - 開始位置)
 			While keywordMatch.Success
 				適用する(doc, keywordMatch, Sgry.Azuki.CharClass.Keyword02)
 				keywordMatch = keywordMatch.NextMatch()

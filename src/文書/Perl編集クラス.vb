@@ -30,11 +30,11 @@ Namespace 文書
 				"new", "next", "open", "our", "package", "print", "ref", "return", "struct", "sub", "undef",
 				"unless", "until", "use", "while"
 			}
-			Dim perl As New System.Text.RegularExpressions.Regex("\b(" & String.Join("|"c, words) & ")\b")
-			Dim perlMatch As System.Text.RegularExpressions.Match = perl.Match(text, 開始位置, 終了位置 - 開始位置)
-			While perlMatch.Success
-				適用する(doc, perlMatch, Sgry.Azuki.CharClass.Keyword02)
-				perlMatch = perlMatch.NextMatch()
+			Dim keyword As New System.Text.RegularExpressions.Regex("\b(" & String.Join("|"c, words) & ")\b")
+			Dim keywordMatch As System.Text.RegularExpressions.Match = keyword.Match(text, 開始位置, 終了位置 - 開始位置)
+			While keywordMatch.Success
+				適用する(doc, keywordMatch, Sgry.Azuki.CharClass.Keyword02)
+				keywordMatch = keywordMatch.NextMatch()
 			End While
 
 			' Takes an optional leading backslash and a second '$', e.g. \$x, @list, $$ref.

@@ -36,22 +36,22 @@ Namespace 文書
 				"global", "if", "import", "in", "is", "lambda", "nonlocal", "not", "or", "pass", "raise", "return", "try",
 				"while", "with", "yield"
 			}
-			Dim python As New System.Text.RegularExpressions.Regex("\b(" & String.Join("|"c, words) & ")\b")
-			Dim keywordMatch As System.Text.RegularExpressions.Match = python.Match(text, 開始位置, 終了位置 - 開始位置)
+			Dim keyword As New System.Text.RegularExpressions.Regex("\b(" & String.Join("|"c, words) & ")\b")
+			Dim keywordMatch As System.Text.RegularExpressions.Match = keyword.Match(text, 開始位置, 終了位置 - 開始位置)
 			While keywordMatch.Success
 				適用する(doc, keywordMatch, Sgry.Azuki.CharClass.Keyword02)
 				keywordMatch = keywordMatch.NextMatch()
 			End While
 
-			Dim words2 As String() = New String() {
+			Dim constantWords As String() = New String() {
 				"False", "None", "True"
 			}
 			' True, False and None take a separate class from the other keywords.
-			Dim python2 As New System.Text.RegularExpressions.Regex("\b(" & String.Join("|"c, words2) & ")\b")
-			Dim python2Match As System.Text.RegularExpressions.Match = python2.Match(text, 開始位置, 終了位置 - 開始位置)
-			While python2Match.Success
-				適用する(doc, python2Match, Sgry.Azuki.CharClass.Keyword03)
-				python2Match = python2Match.NextMatch()
+			Dim constant As New System.Text.RegularExpressions.Regex("\b(" & String.Join("|"c, constantWords) & ")\b")
+			Dim constantMatch As System.Text.RegularExpressions.Match = constant.Match(text, 開始位置, 終了位置 - 開始位置)
+			While constantMatch.Success
+				適用する(doc, constantMatch, Sgry.Azuki.CharClass.Keyword03)
+				constantMatch = constantMatch.NextMatch()
 			End While
 
 			Dim classname As New System.Text.RegularExpressions.Regex("(class)\s+(\w+)")
