@@ -50,56 +50,56 @@ Namespace 文書
 			' URL
 			Dim url As New System.Text.RegularExpressions.Regex("<?" & 正規表現.URLパターン & ">?")
 
-			' Type and level of the line two back (lightest) and the previous line (heavier).
+			' Type and level of the line two back and the previous line.
 			' Starting at 空 means the first line sees two blank lines before it.
-			Dim lightestLineType As 行型 = 行型.空
-			Dim heavierLineType As 行型 = 行型.空
+			Dim prevPrevLineType As 行型 = 行型.空
+			Dim prevLineType As 行型 = 行型.空
 			Dim lineType As 行型 = 行型.空
 
-			Dim lightestLvl As Integer = 0
-			Dim heavierLvl As Integer = 0
+			Dim prevPrevLvl As Integer = 0
+			Dim prevLvl As Integer = 0
 			Dim lvl As Integer = 0
 
 			Dim m As System.Text.RegularExpressions.Match
 
-			Dim ix0, ix1 As Integer
+			Dim lineHead, lineLength As Integer
 
 			For i As Integer = 0 To doc.LineCount - 1
 
-				ix0 = doc.GetLineHeadIndex(i)
-				ix1 = doc.GetLineLength(i)
+				lineHead = doc.GetLineHeadIndex(i)
+				lineLength = doc.GetLineLength(i)
 
 				' Each match is confined to the line, so ^ binds to the line start. Test order
 				' matters: "* * *" is taken as a rule before it can be a list item, and an
 				' indented "- x" as a list before code.
-				m = blank.Match(text, ix0, ix1)
+				m = blank.Match(text, lineHead, lineLength)
 				If m.Success Then
 					lineType = 行型.空
 					lvl = 0
 				Else
-					m = header.Match(text, ix0, ix1)
+					m = header.Match(text, lineHead, lineLength)
 					If m.Success Then
 						lineType = 行型.ヘッダー
 						lvl = m.Groups(1).Value.Length
 					Else
-						m = blockquote.Match(text, ix0, ix1)
+						m = blockquote.Match(text, lineHead, lineLength)
 						If m.Success Then
 							lineType = 行型.引用
 							lvl = 拡張メソッド.現れる回数を数える(m.Value, ">"c)
 						Else
-							m = hr.Match(text, ix0, ix1)
+							m = hr.Match(text, lineHead, lineLength)
 							If m.Success Then
 								lineType = 行型.水平線
 								lvl = 0
 							Else
-								m = li.Match(text, ix0, ix1)
+								m = li.Match(text, lineHead, lineLength)
 								If m.Success Then
 									lineType = 行型.リスト
 									' Tabs count as four spaces; level = indent \ 4 + 1, so 0–3
 									' spaces give 1, and four spaces or one tab give 2.
 									lvl = m.Groups(1).Value.Replace(vbTab, Space(4)).Length \ 4 + 1
 								Else
-									m = code.Match(text, ix0, ix1)
+									m = code.Match(text, lineHead, lineLength)
 									If m.Success Then
 										lineType = 行型.コード
 										lvl = 0
@@ -118,22 +118,22 @@ Namespace 文書
 				Dim startIx, length As Integer
 				Select Case lineType
 					Case 行型.ヘッダー, 行型.引用, 行型.リスト
-						startIx = ix0 + m.Value.Length
-						length = ix1 - m.Value.Length
+						startIx = lineHead + m.Value.Length
+						length = lineLength - m.Value.Length
 					Case 行型.一般
-						startIx = ix0
-						length = ix1
+						startIx = lineHead
+						length = lineLength
 					Case Else
 						startIx = 0
 						length = 0
 				End Select
 
 				' リスト（第2段以降）判定
-				If lineType = 行型.リスト AndAlso lvl > 1 AndAlso heavierLineType <> 行型.リスト Then
+				If lineType = 行型.リスト AndAlso lvl > 1 AndAlso prevLineType <> 行型.リスト Then
 					' A nested item (level 2 or more) stays a list only right after a list line,
 					' or after one blank line that follows a list line; otherwise it is indented
 					' code.
-					If heavierLineType <> 行型.空 OrElse lightestLineType <> 行型.リスト Then
+					If prevLineType <> 行型.空 OrElse prevPrevLineType <> 行型.リスト Then
 						lineType = 行型.コード
 						lvl = 0
 					End If
@@ -141,24 +141,24 @@ Namespace 文書
 
 
 				' 折り返し表示を行末に描画した際の事後修正
-				If (lightestLineType = 行型.リスト AndAlso heavierLineType = 行型.空 AndAlso lineType = 行型.コード) _
+				If (prevPrevLineType = 行型.リスト AndAlso prevLineType = 行型.空 AndAlso lineType = 行型.コード) _
 					Then
 					' For list, then blank, then code, the indented line continues the list item
 					' at its level.
-					lineType = lightestLineType
-					lvl = lightestLvl
+					lineType = prevPrevLineType
+					lvl = prevPrevLvl
 				End If
 
 				' 継続リスト及び引用判定
-				If (heavierLineType = 行型.リスト AndAlso (lineType = 行型.一般 OrElse lineType = 行型.コード)) _
-					OrElse (heavierLineType = 行型.引用 AndAlso (lineType = 行型.一般 OrElse lineType = 行型.コード)) _
-					OrElse (heavierLineType = 行型.一般 AndAlso lineType = 行型.コード) _
+				If (prevLineType = 行型.リスト AndAlso (lineType = 行型.一般 OrElse lineType = 行型.コード)) _
+					OrElse (prevLineType = 行型.引用 AndAlso (lineType = 行型.一般 OrElse lineType = 行型.コード)) _
+					OrElse (prevLineType = 行型.一般 AndAlso lineType = 行型.コード) _
 					Then
 					' After a list or quote line, a plain or indented line continues it at the
 					' same level. After a plain line, an indented line stays plain instead of
 					' starting code.
-					lineType = heavierLineType
-					lvl = heavierLvl
+					lineType = prevLineType
+					lvl = prevLvl
 				End If
 
 				' 色の決定
@@ -210,7 +210,7 @@ Namespace 文書
 				' Line colour covers the whole line; inline passes then recolour within the scan
 				' range, later ones winning.
 				If color.HasValue Then
-					適用する(doc, ix0, ix0 + ix1, color.Value)
+					適用する(doc, lineHead, lineHead + lineLength, color.Value)
 				End If
 
 				If length > 0 Then
@@ -248,10 +248,10 @@ Namespace 文書
 				End If
 
 				' Stored after all adjustments, so a continuation carries down a run of lines.
-				lightestLineType = heavierLineType
-				heavierLineType = lineType
-				lightestLvl = heavierLvl
-				heavierLvl = lvl
+				prevPrevLineType = prevLineType
+				prevLineType = lineType
+				prevPrevLvl = prevLvl
+				prevLvl = lvl
 			Next i
 		End Sub
 
