@@ -92,7 +92,7 @@ Namespace 文書
 				' Only the body (group 2) is reset to class 0 and parsed as Lua; \begin and \end
 				' keep their LaTeX colours.
 				If doc.GetCharClass(luacodeMatch.Index) <> Sgry.Azuki.CharClass.Comment Then
-					適用する(doc, luacodeMatch.Groups(2), CType(0, Sgry.Azuki.CharClass))
+					適用する(doc, luacodeMatch.Groups(2), Sgry.Azuki.CharClass.Normal)
 					編集モードクラス.Lua.埋め込みを解析する(doc, luacodeMatch.Groups(2).Index, luacodeMatch.Groups(2).Index + luacodeMatch.Groups(2).Length)
 				End If
 				luacodeMatch = luacodeMatch.NextMatch()
@@ -120,7 +120,7 @@ Namespace 文書
 					End While
 					' 終端は'}'も含める
 					If depth = 0 Then
-						適用する(doc, directluaMatch.Index + directluaMatch.Length, i, CType(0, Sgry.Azuki.CharClass))
+						適用する(doc, directluaMatch.Index + directluaMatch.Length, i, Sgry.Azuki.CharClass.Normal)
 						編集モードクラス.Lua.埋め込みを解析する(doc, directluaMatch.Index + directluaMatch.Length, i)
 					End If
 				End If
