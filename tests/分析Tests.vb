@@ -71,15 +71,15 @@ Public Class 学年別漢字チェックTests
             CType(非公開(ダイアログ, "cbo学年"), 学年選択ボックス).選択された学年 = 学年クラス.小1
             押す(ダイアログ, "btn更新")
             Assert.Equal("鬱 常用漢字 2", 行の一覧(リスト))
-            Assert.True(文書.IsMarked(4, 1))
-            Assert.False(文書.IsMarked(0, 1))
+            Assert.True(文書.IsMarked(4, 編集ボックス.マークID型.範囲外の漢字))
+            Assert.False(文書.IsMarked(0, 編集ボックス.マークID型.範囲外の漢字))
             リスト.Items(0).Selected = True
             非公開を呼ぶ(リスト, "OnDoubleClick", EventArgs.Empty)
             Dim 開始, 終了 As Integer
             文書.GetSelection(開始, 終了)
             Assert.Equal("2-3", 開始 & "-" & 終了)
             押す(ダイアログ, "btn閉じる")
-            Assert.False(文書.IsMarked(4, 1))
+            Assert.False(文書.IsMarked(4, 編集ボックス.マークID型.範囲外の漢字))
         End Using
     End Sub
 

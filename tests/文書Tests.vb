@@ -117,8 +117,7 @@ Public Class 文書フォームTests
             Dim 箱 = 編集欄(f)
             箱.Document.SetSelection(箱.TextLength, 箱.TextLength)
             ' Enter, as the key reaches the editor.
-            Dim 鍵 As New Message
-            非公開を呼ぶ(箱, "ProcessCmdKey", 鍵, Keys.Enter)
+            非公開を呼ぶ(箱, "ProcessCmdKey", New Message(), Keys.Enter)
             箱.Document.Replace("三行目")
             実行(f, "act保存")
             Assert.Equal(Text.Encoding.GetEncoding(51932).GetBytes("一行目" & vbLf & "二行目" & vbLf & "三行目"), IO.File.ReadAllBytes(パス))
@@ -252,7 +251,6 @@ Public Class 文書フォームTests
         Try
             f.Show()
             Dim 箱 = 編集欄(f)
-            Dim 既定 = 設定クラス.データ
             実行(f, "act右端で折り返す")
             Assert.Equal(Not 設定クラス.既定のデータ.右端で折り返すか, 箱.WordWrap)
             実行(f, "act行番号")

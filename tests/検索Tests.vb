@@ -32,7 +32,7 @@ Public Class 検索ダイアログTests
             Dim ダイアログ = CType(非公開(フォーム, "dlg検索"), Form)
             Dim 文書 = 編集欄(フォーム).Document
             Assert.Equal("abc", 非公開(ダイアログ, "txt検索文字列").Text)
-            Assert.True(文書.IsMarked(4, 0))
+            Assert.True(文書.IsMarked(4, 編集ボックス.マークID型.検索結果))
             押す(ダイアログ, "btn次を検索")
             Assert.Equal("4-7", 選択範囲(フォーム))
             押す(ダイアログ, "btn次を検索")
@@ -41,7 +41,7 @@ Public Class 検索ダイアログTests
             Assert.Equal("4-7", 選択範囲(フォーム))
             押す(ダイアログ, "btn閉じる")
             Assert.False(ダイアログ.Visible)
-            Assert.False(文書.IsMarked(4, 0))
+            Assert.False(文書.IsMarked(4, 編集ボックス.マークID型.検索結果))
         End Using
     End Sub
 
